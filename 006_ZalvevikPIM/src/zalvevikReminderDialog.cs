@@ -392,7 +392,7 @@ namespace Zalvevik.PIM
 				m_objAppoint.ReminderMinutesBeforeStart	= 0;
 			}
 
-			this.m_enumReminderState = enumReminderState.Dismiss;
+			this.m_enumReminderState = enumReminderState.Snooze;
 			// The Appointment setter only adds rows, so the list is emptied here before the dialog
 			// is reused.
 			listView1.Items.Clear();
