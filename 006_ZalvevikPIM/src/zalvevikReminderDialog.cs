@@ -51,23 +51,26 @@ namespace Zalvevik.PIM
 			InitializeComponent();
 
 			//
-			// Setup the Remind list box
+			// Setup the Remind list box with the snooze times btnSnooze_Click knows
 			//
-			cmbRemind.Items.Add("0 minute before start");
-			cmbRemind.Items.Add("1 minute before start");
-			cmbRemind.Items.Add("2 minutes before start");
-			cmbRemind.Items.Add("3 minutes before start");
-			cmbRemind.Items.Add("4 minutes before start");
-			cmbRemind.Items.Add("5 minutes before start");
-			cmbRemind.Items.Add("10 minutes before start");
-			cmbRemind.Items.Add("15 minutes before start");
-			cmbRemind.Items.Add("20 minutes before start");
-			cmbRemind.Items.Add("30 minutes before start");
-			cmbRemind.Items.Add("60 minutes before start");
+			cmbRemind.Items.Add("1 minute");
+			cmbRemind.Items.Add("2 minutes");
+			cmbRemind.Items.Add("3 minutes");
+			cmbRemind.Items.Add("4 minutes");
+			cmbRemind.Items.Add("5 minutes");
+			cmbRemind.Items.Add("10 minutes");
+			cmbRemind.Items.Add("15 minutes");
+			cmbRemind.Items.Add("20 minutes");
+			cmbRemind.Items.Add("30 minutes");
+			cmbRemind.Items.Add("1 hour");
+			cmbRemind.Items.Add("6 hours");
+			cmbRemind.Items.Add("12 hours");
+			cmbRemind.Items.Add("1 day");
+			cmbRemind.Items.Add("1 week");
 
 			// Text is set directly. It shows as the default choice, and the user may also type
 			// into the combo box.
-			cmbRemind.Text		= "5 minutes before start";
+			cmbRemind.Text		= "5 minutes";
 
 			m_enumReminderState	= enumReminderState.None;
 		}
