@@ -248,9 +248,9 @@ Partial Public Class Form1
         ElseIf cmbFillType.SelectedIndex = 7 Then
             ZalvevikDate4.Button.FillType = Zalvevik.enumFillType.Diamond
         ElseIf cmbFillType.SelectedIndex = 8 Then
-            ZalvevikDate4.Button.FillType = Zalvevik.enumFillType.Pyramid
-        ElseIf cmbFillType.SelectedIndex = 9 Then
             ZalvevikDate4.Button.FillType = Zalvevik.enumFillType.Circle
+        ElseIf cmbFillType.SelectedIndex = 9 Then
+            ZalvevikDate4.Button.FillType = Zalvevik.enumFillType.Pyramid
         ElseIf cmbFillType.SelectedIndex = 10 Then
             ZalvevikDate4.Button.FillType = Zalvevik.enumFillType.Ellipse
         End If

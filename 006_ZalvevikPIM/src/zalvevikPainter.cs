@@ -54,26 +54,18 @@ namespace Zalvevik
 					PaintLinear(graphics, rcArea, clrBack, clrBackTo, LinearGradientMode.Vertical, "mirror");
 					break;
 				case enumFillType.Diamond:
-					PaintPath(graphics, rcArea, clrBack, clrBackTo, new PointF[] {
-						new PointF(rcArea.Left + rcArea.Width / 2f, rcArea.Top - rcArea.Height / 2f),
-						new PointF(rcArea.Right + rcArea.Width / 2f, rcArea.Top + rcArea.Height / 2f),
-						new PointF(rcArea.Left + rcArea.Width / 2f, rcArea.Bottom + rcArea.Height / 2f),
-						new PointF(rcArea.Left - rcArea.Width / 2f, rcArea.Top + rcArea.Height / 2f)}, RectangleF.Empty);
-					break;
 				case enumFillType.Pyramid:
-					PaintPath(graphics, rcArea, clrBack, clrBackTo, new PointF[] {
-						new PointF(rcArea.Left, rcArea.Top), new PointF(rcArea.Right, rcArea.Top),
-						new PointF(rcArea.Right, rcArea.Bottom), new PointF(rcArea.Left, rcArea.Bottom)}, RectangleF.Empty);
+					PaintFacets(graphics, rcArea, clrBack, clrBackTo, enumFill == enumFillType.Diamond);
 					break;
 				case enumFillType.Circle:
 				{
-					float fRadius = (float) Math.Sqrt(rcArea.Width * rcArea.Width + rcArea.Height * rcArea.Height) / 2f;
-					PaintPath(graphics, rcArea, clrBack, clrBackTo, null, new RectangleF(
+					float fRadius = Math.Min(rcArea.Width, rcArea.Height) / 2f;
+					PaintPath(graphics, rcArea, clrBack, clrBackTo, new RectangleF(
 						rcArea.Left + rcArea.Width / 2f - fRadius, rcArea.Top + rcArea.Height / 2f - fRadius, 2 * fRadius, 2 * fRadius));
 					break;
 				}
 				case enumFillType.Ellipse:
-					PaintPath(graphics, rcArea, clrBack, clrBackTo, null, new RectangleF(
+					PaintPath(graphics, rcArea, clrBack, clrBackTo, new RectangleF(
 						rcArea.Left - rcArea.Width * 0.21f, rcArea.Top - rcArea.Height * 0.21f, rcArea.Width * 1.42f, rcArea.Height * 1.42f));
 					break;
 				default:
@@ -100,17 +92,37 @@ namespace Zalvevik
 		}
 
 		/// <summary>
-		/// A path gradient with clrTo at the centre and clrFrom at the edge of the polygon (or of
-		/// the ellipse in rcEllipse), clipped to the area.
+		/// Four facets meeting at the centre, each shaded from clrFrom at the area's corner
+		/// (bDiamond) or edge to clrTo at the centre.
 		/// </summary>
-		private static void PaintPath(Graphics graphics, Rectangle rcArea, Color clrFrom, Color clrTo, PointF[] aptPolygon, RectangleF rcEllipse)
+		private static void PaintFacets(Graphics graphics, Rectangle rcArea, Color clrFrom, Color clrTo, bool bDiamond)
+		{
+			PointF ptCentre = new PointF(rcArea.Left + rcArea.Width / 2f, rcArea.Top + rcArea.Height / 2f);
+			PointF[] aptCorner = { new PointF(rcArea.Left, rcArea.Top), new PointF(rcArea.Right, rcArea.Top), new PointF(rcArea.Right, rcArea.Bottom), new PointF(rcArea.Left, rcArea.Bottom) };
+			PointF[] aptMid = new PointF[4];
+			for(int n = 0; n < 4; n++)
+				aptMid[n] = new PointF((aptCorner[n].X + aptCorner[(n + 1) % 4].X) / 2, (aptCorner[n].Y + aptCorner[(n + 1) % 4].Y) / 2);
+
+			for(int n = 0; n < 4; n++)
+			{
+				PointF[] aptFacet = bDiamond ? new PointF[] { aptCorner[n], aptMid[n], ptCentre, aptMid[(n + 3) % 4] } : new PointF[] { aptCorner[n], aptCorner[(n + 1) % 4], ptCentre };
+				using(LinearGradientBrush brush = new LinearGradientBrush(bDiamond ? aptCorner[n] : aptMid[n], ptCentre, clrFrom, clrTo))
+				{
+					brush.WrapMode = WrapMode.TileFlipXY;
+					graphics.FillPolygon(brush, aptFacet);
+				}
+			}
+		}
+
+		/// <summary>
+		/// A path gradient with clrTo at the centre and clrFrom at the edge of the ellipse in
+		/// rcEllipse, clipped to the area.
+		/// </summary>
+		private static void PaintPath(Graphics graphics, Rectangle rcArea, Color clrFrom, Color clrTo, RectangleF rcEllipse)
 		{
 			using(GraphicsPath path = new GraphicsPath())
 			{
-				if(aptPolygon != null)
-					path.AddPolygon(aptPolygon);
-				else
-					path.AddEllipse(rcEllipse);
+				path.AddEllipse(rcEllipse);
 
 				using(SolidBrush brushBack = new SolidBrush(clrFrom))
 					graphics.FillRectangle(brushBack, rcArea);
