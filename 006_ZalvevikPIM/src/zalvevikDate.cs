@@ -306,7 +306,7 @@ namespace Zalvevik.WinControl.Date
 		/// <summary>
 		/// The selected day.
 		/// </summary>
-		[Category("Date")]
+		[Category("Calendar")]
 		[Description("The selected day.")]
 		public DateTime Date
 		{
@@ -317,7 +317,7 @@ namespace Zalvevik.WinControl.Date
 		/// <summary>
 		/// A day of the month shown.
 		/// </summary>
-		[Category("Date")]
+		[Category("Calendar")]
 		[Description("A day of the month shown.")]
 		public DateTime ShowDate
 		{
@@ -328,7 +328,7 @@ namespace Zalvevik.WinControl.Date
 		/// <summary>
 		/// Whether a click on a day selects it.
 		/// </summary>
-		[Category("Date")]
+		[Category("Calendar")]
 		[Description("Whether a click on a day selects it.")]
 		[DefaultValue(enumSelectType.Single)]
 		public enumSelectType SelectType
@@ -400,7 +400,7 @@ namespace Zalvevik.WinControl.Date
 		/// <summary>
 		/// The formats that paint single days or ranges of days.
 		/// </summary>
-		[Category("Date")]
+		[Category("Calendar")]
 		[Description("The formats that paint single days or ranges of days.")]
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public DayFormatCollection DayFormats
