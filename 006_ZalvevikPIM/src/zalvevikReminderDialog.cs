@@ -51,22 +51,9 @@ namespace Zalvevik.PIM
 			InitializeComponent();
 
 			//
-			// Setup the Remind list box with the snooze times btnSnooze_Click knows
+			// Setup the Remind list box
 			//
-			cmbRemind.Items.Add("1 minute");
-			cmbRemind.Items.Add("2 minutes");
-			cmbRemind.Items.Add("3 minutes");
-			cmbRemind.Items.Add("4 minutes");
-			cmbRemind.Items.Add("5 minutes");
-			cmbRemind.Items.Add("10 minutes");
-			cmbRemind.Items.Add("15 minutes");
-			cmbRemind.Items.Add("20 minutes");
-			cmbRemind.Items.Add("30 minutes");
-			cmbRemind.Items.Add("1 hour");
-			cmbRemind.Items.Add("6 hours");
-			cmbRemind.Items.Add("12 hours");
-			cmbRemind.Items.Add("1 day");
-			cmbRemind.Items.Add("1 week");
+			AddSnoozeTimes();
 
 			// Text is set directly. It shows as the default choice, and the user may also type
 			// into the combo box.
@@ -90,20 +77,7 @@ namespace Zalvevik.PIM
 			//
 			// Setup the Remind combo box
 			//
-			cmbRemind.Items.Add("1 minute");
-			cmbRemind.Items.Add("2 minutes");
-			cmbRemind.Items.Add("3 minutes");
-			cmbRemind.Items.Add("4 minutes");
-			cmbRemind.Items.Add("5 minutes");
-			cmbRemind.Items.Add("10 minutes");
-			cmbRemind.Items.Add("15 minutes");
-			cmbRemind.Items.Add("20 minutes");
-			cmbRemind.Items.Add("30 minutes");
-			cmbRemind.Items.Add("1 hour");
-			cmbRemind.Items.Add("6 hours");
-			cmbRemind.Items.Add("12 hours");
-			cmbRemind.Items.Add("1 day");
-			cmbRemind.Items.Add("1 week");
+			AddSnoozeTimes();
 
 			// Must equal one of the strings btnSnooze_Click tests for, or Snooze disarms the
 			// reminder.
@@ -143,6 +117,27 @@ namespace Zalvevik.PIM
 			this.listView1.Items.Add(listViewItem);
 
 			m_enumReminderState	= enumReminderState.None;
+		}
+
+		/// <summary>
+		/// Fills the Remind combo box with the snooze times btnSnooze_Click knows.
+		/// </summary>
+		private void AddSnoozeTimes()
+		{
+			cmbRemind.Items.Add("1 minute");
+			cmbRemind.Items.Add("2 minutes");
+			cmbRemind.Items.Add("3 minutes");
+			cmbRemind.Items.Add("4 minutes");
+			cmbRemind.Items.Add("5 minutes");
+			cmbRemind.Items.Add("10 minutes");
+			cmbRemind.Items.Add("15 minutes");
+			cmbRemind.Items.Add("20 minutes");
+			cmbRemind.Items.Add("30 minutes");
+			cmbRemind.Items.Add("1 hour");
+			cmbRemind.Items.Add("6 hours");
+			cmbRemind.Items.Add("12 hours");
+			cmbRemind.Items.Add("1 day");
+			cmbRemind.Items.Add("1 week");
 		}
 
 		/// <summary>
