@@ -5,6 +5,9 @@ using System.Windows.Forms;
 using Xunit;
 using Zalvevik.WinControl.DayView;
 
+// Fonts matched by libgdiplus from two test classes at once can crash fontconfig.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 namespace Zalvevik.PIM.Tests
 {
 	public class DayViewTests
