@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Drawing;
 using System.Globalization;
+using System.Text;
 using System.Windows.Forms;
 using Zalvevik.PIM;
 
@@ -116,6 +117,29 @@ namespace Zalvevik
 				format.Trimming = StringTrimming.EllipsisCharacter;
 				graphics.DrawString(strText, fnt, brush, rc, format);
 			}
+		}
+
+		/// <summary>
+		/// A date written by the codes of a DateFormat: d the day name, D the short day name, M the
+		/// month name from astrMonthNames, n the day of the month, Y the year (two digits when
+		/// bTwoDigitYear); other characters are kept. "D M n/Y" gives "Mon Nov 29/04".
+		/// </summary>
+		internal static string FormatDate(string strFormat, DateTime dt, string[] astrMonthNames, bool bTwoDigitYear)
+		{
+			StringBuilder sb = new StringBuilder();
+			foreach(char ch in strFormat)
+			{
+				switch(ch)
+				{
+					case 'd': sb.Append(dt.ToString("dddd")); break;
+					case 'D': sb.Append(dt.ToString("ddd")); break;
+					case 'M': sb.Append(astrMonthNames[dt.Month - 1]); break;
+					case 'n': sb.Append(dt.Day); break;
+					case 'Y': sb.Append(dt.ToString(bTwoDigitYear ? "yy" : "yyyy")); break;
+					default: sb.Append(ch); break;
+				}
+			}
+			return sb.ToString();
 		}
 
 		#endregion

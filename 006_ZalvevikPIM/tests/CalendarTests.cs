@@ -149,10 +149,10 @@ namespace Zalvevik.PIM.Tests
 		public void DateFormatCodesAndTwoDigitYears()
 		{
 			zalvevikCalendar cal = Make();
-			cal.DateFormat = "d D M n/Y";
-			Assert.Equal("29 Mon Nov 11/2004", cal.FormatDate(new DateTime(2004, 11, 29)));
+			cal.DateFormat = "n d M n/Y";
+			Assert.Equal("29 Monday Nov 29/2004", cal.FormatDate(new DateTime(2004, 11, 29)));
 			cal.YearFormat = enumYearDisplay.TwoDigits;
-			Assert.Equal("29 Mon Nov 11/04", cal.FormatDate(new DateTime(2004, 11, 29)));
+			Assert.Equal("29 Monday Nov 29/04", cal.FormatDate(new DateTime(2004, 11, 29)));
 		}
 	}
 }
