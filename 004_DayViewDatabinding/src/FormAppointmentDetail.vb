@@ -1,10 +1,10 @@
 ''' <summary>
-''' Shows the appointment that FormMain's EditAppointment hands over: its start and end, the
-''' all-day flag, the subject, and the contact and location picked from the day view's lists
-''' (0 is none). OK writes the edits into the appointment at FormMain's intAppointment2Edit and
-''' saves it through SaveAppointment2Table; Cancel changes nothing.
+''' Shows the appointment that FormMain hands over: its start and end, the all-day flag, the
+''' subject, and the contact and location picked from the control's lists (0 is none). OK is the
+''' owner's own part (FormAppointmentDetail.DayView.vb here; 005 takes this file with its own
+''' part); Cancel changes nothing.
 ''' </summary>
-Public Class FormAppointmentDetail
+Partial Public Class FormAppointmentDetail
 	Inherits System.Windows.Forms.Form
 
 	Public intContactIDStart As Integer
@@ -79,30 +79,31 @@ Public Class FormAppointmentDetail
 		Dim fm As FormMain = CType(Owner, FormMain)
 		ComboBoxContact.Items.Add("(none)")
 		ComboBoxContact.SelectedIndex = 0
-		For Each l_CT As Zalvevik.PIM.zalvevikContactItem In fm.ZalvevikDayView1.Contacts
+		For Each l_CT As Zalvevik.PIM.zalvevikContactItem In Contacts(fm)
 			ComboBoxContact.Items.Add(l_CT.Label())
 			If l_CT.RecordID = intContactIDStart Then ComboBoxContact.SelectedIndex = ComboBoxContact.Items.Count - 1
 		Next
 		ComboBoxLocation.Items.Add("(none)")
 		ComboBoxLocation.SelectedIndex = 0
-		For Each l_LC As Zalvevik.PIM.zalvevikLocationItem In fm.ZalvevikDayView1.Locations
+		For Each l_LC As Zalvevik.PIM.zalvevikLocationItem In Locations(fm)
 			ComboBoxLocation.Items.Add(l_LC.Title)
 			If l_LC.RecordID = intLocationIDStart Then ComboBoxLocation.SelectedIndex = ComboBoxLocation.Items.Count - 1
 		Next
 	End Sub
 
-	Private Sub ButtonOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
-		Dim fm As FormMain = CType(Owner, FormMain)
-		Dim dvAppt As Zalvevik.PIM.zalvevikAppointmentItem = fm.ZalvevikDayView1.Appointments.Item(fm.intAppointment2Edit)
-		' Entry 0 of each list is "(none)"; the others follow the day view's collections.
-		fm.intAppointmentContactID = If(ComboBoxContact.SelectedIndex > 0, fm.ZalvevikDayView1.Contacts.Item(ComboBoxContact.SelectedIndex - 1).RecordID, 0)
-		fm.intAppointmentLocationID = If(ComboBoxLocation.SelectedIndex > 0, fm.ZalvevikDayView1.Locations.Item(ComboBoxLocation.SelectedIndex - 1).RecordID, 0)
-		dvAppt.Start = DateTimePickerStartDate.Value.Date + DateTimePickerStartTime.Value.TimeOfDay
-		dvAppt.End = DateTimePickerEndDate.Value.Date + DateTimePickerEndTime.Value.TimeOfDay
-		dvAppt.AllDayEvent = CheckBoxAllDay.Checked
-		dvAppt.Text = TextBoxSubject.Text
-		dvAppt.ContactID = fm.intAppointmentContactID.ToString
-		dvAppt.LocationID = fm.intAppointmentLocationID.ToString
-		fm.SaveAppointment2Table(dvAppt)
+	''' <summary>
+	''' Writes the pickers, the flag, the subject and the chosen contact and location into the
+	''' appointment; the ids also go to FormMain's intAppointmentContactID/intAppointmentLocationID.
+	''' </summary>
+	Private Sub WriteEdits(ByVal fm As FormMain, ByVal appt As Zalvevik.PIM.zalvevikAppointmentItem)
+		' Entry 0 of each list is "(none)"; the others follow the control's collections.
+		fm.intAppointmentContactID = If(ComboBoxContact.SelectedIndex > 0, Contacts(fm).Item(ComboBoxContact.SelectedIndex - 1).RecordID, 0)
+		fm.intAppointmentLocationID = If(ComboBoxLocation.SelectedIndex > 0, Locations(fm).Item(ComboBoxLocation.SelectedIndex - 1).RecordID, 0)
+		appt.Start = DateTimePickerStartDate.Value.Date + DateTimePickerStartTime.Value.TimeOfDay
+		appt.End = DateTimePickerEndDate.Value.Date + DateTimePickerEndTime.Value.TimeOfDay
+		appt.AllDayEvent = CheckBoxAllDay.Checked
+		appt.Text = TextBoxSubject.Text
+		appt.ContactID = fm.intAppointmentContactID.ToString
+		appt.LocationID = fm.intAppointmentLocationID.ToString
 	End Sub
 End Class
