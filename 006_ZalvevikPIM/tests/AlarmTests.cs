@@ -52,7 +52,7 @@ namespace Zalvevik.PIM.Tests
 				Assert.Equal(1, nFired);
 				Assert.Same(due, fired);
 				Assert.False(due.ReminderSet);
-				Assert.Equal(1, dex.Alarms.Count);
+				Assert.Single(dex.Alarms);
 				Assert.Same(later, dex.Alarms[0]);
 			}
 		}
@@ -72,7 +72,7 @@ namespace Zalvevik.PIM.Tests
 
 				Assert.True(snoozed.ReminderSet);
 				Assert.Equal(7, snoozed.ReminderMinutesBeforeStart);
-				Assert.Equal(1, dex.Alarms.Count);
+				Assert.Single(dex.Alarms);
 			}
 			using(galriDex dex = new galriDex())
 			{

@@ -94,7 +94,7 @@ namespace Zalvevik.PIM.Tests
 		{
 			zalvevikAppointmentItem itemAdded = null;
 			int nTextIndex = -1;
-			m_dv.BeforeAppointmentAdd += delegate(object sender, BeforeAppointmentAddEventArgs e) { itemAdded = e.Appointment; Assert.Equal(0, m_dv.Appointments.Count); };
+			m_dv.BeforeAppointmentAdd += delegate(object sender, BeforeAppointmentAddEventArgs e) { itemAdded = e.Appointment; Assert.Empty(m_dv.Appointments); };
 			m_dv.AppointmentTextChange += delegate(object sender, AppointmentTextChangeEventArgs e) { nTextIndex = e.Index; };
 
 			Mouse("MouseDown", MouseButtons.Left, At(2, 9, 10, 2), 1);
