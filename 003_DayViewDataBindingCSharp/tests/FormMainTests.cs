@@ -14,14 +14,19 @@ namespace DayViewDataBindingCSharp.Tests
 	{
 		private FormMain m_frm;
 
-		// A fresh database from the script, where the program looks for it.
 		public FormMainTests()
+		{
+			MakeDatabase("");
+			m_frm = Open();
+		}
+
+		// A fresh database from the script and the statements after it, where the program looks for it.
+		private static void MakeDatabase(string strMore)
 		{
 			string strDb = Path.Combine(Application.StartupPath, "DayViewDemo.mdb");
 			string strSql = Path.Combine(Path.GetDirectoryName(typeof(FormMainTests).Assembly.Location), "DayViewDemo.sql");
 			File.Delete(strDb);
-			Process.Start(new ProcessStartInfo("sqlite3", "\"" + strDb + "\" \".read '" + strSql + "'\"") { UseShellExecute = false }).WaitForExit();
-			m_frm = Open();
+			Process.Start(new ProcessStartInfo("sqlite3", "\"" + strDb + "\" \".read '" + strSql + "'\" \"" + strMore + "\"") { UseShellExecute = false }).WaitForExit();
 		}
 
 		public void Dispose()
@@ -103,6 +108,9 @@ namespace DayViewDataBindingCSharp.Tests
 			Assert.Equal(4, View.Contacts.Count);
 			Assert.Equal(4, View.Locations.Count);
 			Assert.Equal(DateTime.Today.AddHours(9), Find("1").Start);
+			// The seeded Sunday is the seventh day shown, the last one the query must reach.
+			MakeDatabase("INSERT INTO Appointments (StartDateTime, EndDateTime) VALUES ('2004-10-31 09:00:00', '2004-10-31 10:00:00')");
+			Assert.Equal(DateTime.Today.AddDays(6).AddHours(9), Restart().Appointments[10].Start);
 		}
 
 		[Fact]

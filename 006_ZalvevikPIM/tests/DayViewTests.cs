@@ -132,6 +132,8 @@ namespace Zalvevik.PIM.Tests
 			Assert.Equal(nIndex, nDouble);
 			Mouse("MouseDown", MouseButtons.Left, At(0, 9.5, 10, 0), 1);
 			Assert.Equal(0, nSelected);
+			m_dv.Appointments.RemoveAt(0);
+			Assert.Equal(-1, m_dv.SelectedAppointment);
 		}
 
 		[Fact]
