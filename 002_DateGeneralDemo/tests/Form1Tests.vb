@@ -16,8 +16,12 @@ Public Class Form1Tests
     <Fact>
     Public Sub GeneralTabGridEditsNovember2004Calendar()
         Dim f = Shown()
-        Assert.Same(f.ZalvevikDate1, f.PropertyGrid1.SelectedObject)
-        Assert.Equal(New Date(2004, 11, 17), f.ZalvevikDate1.ShowDate)
+        Dim objEdited = f.PropertyGrid1.SelectedObject
+        ' As the grid writes an edit: through the property's descriptor on its selected object.
+        ComponentModel.TypeDescriptor.GetProperties(objEdited)("BackColor").SetValue(objEdited, Color.Gold)
+        Dim bmp As New Bitmap(f.ZalvevikDate1.Width, f.ZalvevikDate1.Height)
+        f.ZalvevikDate1.DrawToBitmap(bmp, New Rectangle(Point.Empty, bmp.Size))
+        Assert.Equal(Color.Gold.ToArgb(), bmp.GetPixel(bmp.Width - 2, bmp.Height - 2).ToArgb())
         f.Close()
     End Sub
 

@@ -1,4 +1,5 @@
--- DayViewDemo.mdb of 003 and 004, as the SQLite file the Jet stand-in (stubs/JetOleDb) opens.
+-- DayViewDemo.mdb of 003 and 004 and CTdotNetDemoData.mdb of 005, as the SQLite file the Jet
+-- stand-in (stubs/JetOleDb) opens.
 -- Dates are text 'yyyy-MM-dd HH:mm:ss', so text order is date order. DataBaseDate is the Monday
 -- of the seeded week; MakeAppointmentsCurrent shifts the appointments by the days since then.
 CREATE TABLE System (DataBaseDate DATETIME);

@@ -10,7 +10,7 @@ Public Class FormMainTests
     ' A fresh database from the script, where the program looks for it.
     Public Sub New()
         Dim db = IO.Path.Combine(Application.StartupPath, "CTdotNetDemoData.mdb")
-        Dim sql = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(FormMainTests).Assembly.Location), "CTdotNetDemoData.sql")
+        Dim sql = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(FormMainTests).Assembly.Location), "DayViewDemo.sql")
         IO.File.Delete(db)
         Process.Start(New ProcessStartInfo("sqlite3", """" & db & """ "".read '" & sql & "'""") With {.UseShellExecute = False}).WaitForExit()
         m_f = Start()

@@ -440,12 +440,7 @@ namespace Zalvevik.WinControl.Date
 		/// </summary>
 		private DateTime FirstDay
 		{
-			get
-			{
-				DateTime dtFirst = new DateTime(m_dtShowDate.Year, m_dtShowDate.Month, 1);
-				int nFirstDayOfWeek = (int) CultureInfo.CurrentCulture.DateTimeFormat.FirstDayOfWeek;
-				return dtFirst.AddDays(-(((int) dtFirst.DayOfWeek - nFirstDayOfWeek + 7) % 7));
-			}
+			get { return zalvevikDays.RowStart(new DateTime(m_dtShowDate.Year, m_dtShowDate.Month, 1)); }
 		}
 
 		/// <summary>
@@ -456,11 +451,7 @@ namespace Zalvevik.WinControl.Date
 			int nIndex = (int) (dtDay.Date - FirstDay).TotalDays;
 			if(nIndex < 0 || nIndex >= 42)
 				return Rectangle.Empty;
-
-			Rectangle rcDays = DaysArea;
-			int nLeft = rcDays.X + nIndex % 7 * rcDays.Width / 7;
-			int nTop = rcDays.Y + nIndex / 7 * rcDays.Height / 6;
-			return new Rectangle(nLeft, nTop, rcDays.X + (nIndex % 7 + 1) * rcDays.Width / 7 - nLeft, rcDays.Y + (nIndex / 7 + 1) * rcDays.Height / 6 - nTop);
+			return zalvevikDays.Cell(DaysArea, 6, nIndex / 7, nIndex % 7);
 		}
 
 		/// <summary>
@@ -580,11 +571,9 @@ namespace Zalvevik.WinControl.Date
 				ShowDate = m_dtShowDate.AddMonths(m_nScrollChange);
 			else if(m_enumSelectType == enumSelectType.Single)
 			{
-				for(int nIndex = 0; nIndex < 42; nIndex++)
-				{
-					if(DayRectangle(FirstDay.AddDays(nIndex)).Contains(e.X, e.Y))
-						Date = FirstDay.AddDays(nIndex);
-				}
+				int nIndex = zalvevikDays.CellAt(DaysArea, 6, e.X, e.Y);
+				if(nIndex >= 0)
+					Date = FirstDay.AddDays(nIndex);
 			}
 		}
 

@@ -157,8 +157,8 @@ namespace Zalvevik
 		/// </summary>
 		internal bool IsEnabled(DateTime dt)
 		{
-			foreach(zalvevikDayFormat df in m_colFormats)
-				if(!df.Enabled && Covers(df.Start, df.End, dt))
+			foreach(zalvevikDayFormat dayFormat in m_colFormats)
+				if(!dayFormat.Enabled && Covers(dayFormat.Start, dayFormat.End, dt))
 					return false;
 			return true;
 		}
@@ -174,14 +174,14 @@ namespace Zalvevik
 			bool bEnabled = IsEnabled(dt);
 			List<zalvevikDayFormat> arrFormats = new List<zalvevikDayFormat>();
 
-			foreach(zalvevikDayFormat df in m_colFormats)
+			foreach(zalvevikDayFormat dayFormat in m_colFormats)
 			{
-				if(!Covers(df.Start, df.End, dt))
+				if(!Covers(dayFormat.Start, dayFormat.End, dt))
 					continue;
-				arrFormats.Add(df);
-				zalvevikPainter.PaintBackground(graphics, rc, df.BackColor, df.BackColorTo, df.FillType == enumFillType.None ? enumFillType.Solid : df.FillType);
-				if(!df.ForeColor.IsEmpty)
-					clrFore = df.ForeColor;
+				arrFormats.Add(dayFormat);
+				zalvevikPainter.PaintBackground(graphics, rc, dayFormat.BackColor, dayFormat.BackColorTo, dayFormat.FillType == enumFillType.None ? enumFillType.Solid : dayFormat.FillType);
+				if(!dayFormat.ForeColor.IsEmpty)
+					clrFore = dayFormat.ForeColor;
 			}
 			if(bSelected && bEnabled)
 			{
@@ -194,11 +194,11 @@ namespace Zalvevik
 			Size szDate = Size.Ceiling(graphics.MeasureString(strDate, fntDate)) + new Size(2, 0);
 			DrawText(graphics, strDate, fntDate, clrFore, Align(rc, szDate, enumDateAlign, ptDateOffset), StringAlignment.Near);
 
-			foreach(zalvevikDayFormat df in arrFormats)
+			foreach(zalvevikDayFormat dayFormat in arrFormats)
 			{
-				m_objDex.PaintPIMImage(graphics, Align(rc, new Size(16, 16), m_enumImageAlign, m_ptImageOffset), df.Image);
-				Font fnt = df.Font ?? fntDate;
-				DrawText(graphics, df.Text, fnt, clrFore, Align(rc, new Size(rc.Width - 4, fnt.Height), ContentAlignment.BottomLeft, new Point(2, -1)), StringAlignment.Near);
+				m_objDex.PaintPIMImage(graphics, Align(rc, new Size(16, 16), m_enumImageAlign, m_ptImageOffset), dayFormat.Image);
+				Font fnt = dayFormat.Font ?? fntDate;
+				DrawText(graphics, dayFormat.Text, fnt, clrFore, Align(rc, new Size(rc.Width - 4, fnt.Height), ContentAlignment.BottomLeft, new Point(2, -1)), StringAlignment.Near);
 			}
 		}
 
@@ -206,9 +206,9 @@ namespace Zalvevik
 
 		#region Appointments
 
-		private static bool Overlaps(zalvevikAppointmentItem app, DateTime dtFrom, DateTime dtTo)
+		private static bool Overlaps(zalvevikAppointmentItem objAppoint, DateTime dtFrom, DateTime dtTo)
 		{
-			return app.Start.Date <= dtTo && dtFrom <= app.End.Date;
+			return objAppoint.Start.Date <= dtTo && dtFrom <= objAppoint.End.Date;
 		}
 
 		/// <summary>
@@ -231,19 +231,19 @@ namespace Zalvevik
 				for(int i = 0; i < nCount; i++)
 					if(Overlaps(m_colAppointments[i], dtFirst, dtLast))
 						arrOrder.Add(i);
-				arrOrder.Sort(delegate(int a, int b)
+				arrOrder.Sort(delegate(int nFirst, int nSecond)
 				{
-					int n = m_colAppointments[a].Start.Date.CompareTo(m_colAppointments[b].Start.Date);
-					if(n == 0)
-						n = m_colAppointments[b].End.Date.CompareTo(m_colAppointments[a].End.Date);
-					return n != 0 ? n : a.CompareTo(b);
+					int nCompare = m_colAppointments[nFirst].Start.Date.CompareTo(m_colAppointments[nSecond].Start.Date);
+					if(nCompare == 0)
+						nCompare = m_colAppointments[nSecond].End.Date.CompareTo(m_colAppointments[nFirst].End.Date);
+					return nCompare != 0 ? nCompare : nFirst.CompareTo(nSecond);
 				});
 				for(int i = 0; i < arrOrder.Count; i++)
 				{
-					zalvevikAppointmentItem app = m_colAppointments[arrOrder[i]];
+					zalvevikAppointmentItem objAppoint = m_colAppointments[arrOrder[i]];
 					int nLine = 0;
 					for(int j = 0; j < i; j++)
-						if(anLine[arrOrder[j]] == nLine && Overlaps(m_colAppointments[arrOrder[j]], app.Start.Date, app.End.Date))
+						if(anLine[arrOrder[j]] == nLine && Overlaps(m_colAppointments[arrOrder[j]], objAppoint.Start.Date, objAppoint.End.Date))
 						{
 							nLine++;
 							j = -1;
@@ -264,17 +264,17 @@ namespace Zalvevik
 					Rectangle rc = new Rectangle(rcArea.X, rcArea.Y + nLine * (m_nAppointmentHeight + 1), rcArea.Width, m_nAppointmentHeight);
 					if(rc.Bottom > rcArea.Bottom)
 						continue;
-					Bar bar = m_bSorted ? arrBars.FindLast(delegate(Bar b) { return b.m_nIndex == i; }) : null;
-					if(bar != null && bar.m_dtLast == dt.AddDays(-1) && bar.m_rc.Y == rc.Y)
-						bar.m_rc = Rectangle.Union(bar.m_rc, rc);
+					Bar objBar = m_bSorted ? arrBars.FindLast(delegate(Bar objLast) { return objLast.m_nIndex == i; }) : null;
+					if(objBar != null && objBar.m_dtLast == dt.AddDays(-1) && objBar.m_rc.Y == rc.Y)
+						objBar.m_rc = Rectangle.Union(objBar.m_rc, rc);
 					else
 					{
-						bar = new Bar();
-						bar.m_nIndex = i;
-						bar.m_rc = rc;
-						arrBars.Add(bar);
+						objBar = new Bar();
+						objBar.m_nIndex = i;
+						objBar.m_rc = rc;
+						arrBars.Add(objBar);
 					}
-					bar.m_dtLast = dt;
+					objBar.m_dtLast = dt;
 				}
 			}
 			return arrBars;
@@ -286,12 +286,12 @@ namespace Zalvevik
 		/// </summary>
 		internal void PaintBars(Graphics graphics, List<Bar> arrBars, Font fnt)
 		{
-			foreach(Bar bar in arrBars)
+			foreach(Bar objBar in arrBars)
 			{
-				zalvevikAppointmentItem app = m_colAppointments[bar.m_nIndex];
-				zalvevikPainter.PaintBackground(graphics, bar.m_rc, app.BackColor.IsEmpty ? m_clrAppointmentBack : app.BackColor, app.BackColorTo, app.FillType);
-				zalvevikPainter.PaintBorder(graphics, bar.m_rc, app.BorderType, Color.Empty);
-				DrawText(graphics, app.Text, app.Font ?? fnt, app.ForeColor.IsEmpty ? m_clrAppointmentFore : app.ForeColor, Rectangle.Inflate(bar.m_rc, -2, 0), StringAlignment.Near);
+				zalvevikAppointmentItem objAppoint = m_colAppointments[objBar.m_nIndex];
+				zalvevikPainter.PaintBackground(graphics, objBar.m_rc, objAppoint.BackColor.IsEmpty ? m_clrAppointmentBack : objAppoint.BackColor, objAppoint.BackColorTo, objAppoint.FillType);
+				zalvevikPainter.PaintBorder(graphics, objBar.m_rc, objAppoint.BorderType, Color.Empty);
+				DrawText(graphics, objAppoint.Text, objAppoint.Font ?? fnt, objAppoint.ForeColor.IsEmpty ? m_clrAppointmentFore : objAppoint.ForeColor, Rectangle.Inflate(objBar.m_rc, -2, 0), StringAlignment.Near);
 			}
 		}
 

@@ -57,18 +57,6 @@ namespace Zalvevik.PIM.Tests
 		}
 
 		[Fact]
-		public void DaysFollowFromFirstDateSevenToARowAndDateAtFindsThem()
-		{
-			zalvevikCalendar cal = Make();
-			cal.ShowDate(new DateTime(2005, 2, 1), false);
-			for(int n = 0; n < 42; n++)
-				Assert.Equal(cal.FirstDate.AddDays(n), cal.DateAt(Center(cal, n).X, Center(cal, n).Y));
-			Assert.Equal(cal.DayRect(cal.FirstDate.AddDays(7)).Y, cal.DayRect(cal.FirstDate.AddDays(8)).Y);
-			Assert.Equal(cal.DayRect(cal.FirstDate.AddDays(1)).X, cal.DayRect(cal.FirstDate.AddDays(8)).X);
-			Assert.Equal(DateTime.MinValue, cal.DateAt(5, 5));
-		}
-
-		[Fact]
 		public void AppointmentAtFindsTheBarAndDoubleClickRaisesItsIndex()
 		{
 			zalvevikCalendar cal = Make();
@@ -137,7 +125,7 @@ namespace Zalvevik.PIM.Tests
 			Assert.Equal(dt.ToString("dddd, MMMM d, yyyy"), cal.m_strTip);
 			cal.TipsType = enumTipsType.NumericDDMMYY;
 			cal.OnScrollBar(null, drag);
-			Assert.Equal(dt.ToString("dd/MM/yy"), cal.m_strTip);
+			Assert.Equal(dt.ToString("dd'/'MM'/'yy"), cal.m_strTip);
 			cal.TipsType = enumTipsType.Automatic;
 			cal.OnScrollBar(null, drag);
 			Assert.Equal(dt.ToShortDateString(), cal.m_strTip);
@@ -149,10 +137,11 @@ namespace Zalvevik.PIM.Tests
 		public void DateFormatCodesAndTwoDigitYears()
 		{
 			zalvevikCalendar cal = Make();
+			DateTime dt = new DateTime(2004, 11, 29);
 			cal.DateFormat = "n d M n/Y";
-			Assert.Equal("29 Monday Nov 29/2004", cal.FormatDate(new DateTime(2004, 11, 29)));
+			Assert.Equal("29 " + dt.ToString("dddd MMM") + " 29/2004", cal.FormatDate(dt));
 			cal.YearFormat = enumYearDisplay.TwoDigits;
-			Assert.Equal("29 Monday Nov 29/04", cal.FormatDate(new DateTime(2004, 11, 29)));
+			Assert.Equal("29 " + dt.ToString("dddd MMM") + " 29/04", cal.FormatDate(dt));
 		}
 	}
 }

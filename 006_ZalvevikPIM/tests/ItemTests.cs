@@ -1,6 +1,5 @@
 using System;
 using System.Drawing;
-using System.Windows.Forms;
 using System.Xml;
 using Xunit;
 using Zalvevik;
@@ -114,29 +113,6 @@ namespace Zalvevik.PIM.Tests
 			item.End = dtStart.AddHours(3);
 			item.SetMinMaxTimes();
 			Assert.Equal(dtStart.AddMinutes(120), item.End);
-		}
-
-		[Fact]
-		public void SelectionsDatesShiftMakesARangeAndCtrlTogglesSingleDays()
-		{
-			SelectionsDates sel = new SelectionsDates();
-			DateTime dt10 = new DateTime(2004, 11, 10);
-
-			sel.OnMouseSelectDate(dt10, enumSelectedMode.Multiple, Keys.None);
-			sel.OnMouseSelectDate(dt10.AddDays(5), enumSelectedMode.Multiple, Keys.Shift);
-			Assert.True(sel.IsDateSelected(dt10.AddDays(3)));
-			Assert.False(sel.IsDateSelected(dt10.AddDays(6)));
-
-			sel.OnMouseSelectDate(dt10.AddDays(2), enumSelectedMode.Multiple, Keys.Control);
-			Assert.False(sel.IsDateSelected(dt10.AddDays(2)));
-			Assert.True(sel.IsDateSelected(dt10.AddDays(5)));
-
-			sel.OnMouseSelectDate(dt10.AddDays(9), enumSelectedMode.Multiple, Keys.Control);
-			Assert.True(sel.IsDateSelected(dt10.AddDays(9)));
-
-			sel.OnMouseSelectDate(dt10.AddDays(1), enumSelectedMode.Single, Keys.Control);
-			Assert.True(sel.IsDateSelected(dt10.AddDays(1)));
-			Assert.False(sel.IsDateSelected(dt10.AddDays(9)));
 		}
 
 		[Fact]

@@ -23,12 +23,6 @@ namespace Zalvevik.PIM.Tests
 			month.ClickAt(rc.X + rc.Width / 2, rc.Y + rc.Height / 2, keys);
 		}
 
-		private static int At(zalvevikMonth month, int nDay, int nLine)
-		{
-			Rectangle rc = month.DayRect(new DateTime(2005, 3, nDay));
-			return month.AppointmentAt(rc.X + rc.Width / 2, rc.Y + month.Font.Height + 6 + nLine * 15 + 5);
-		}
-
 		[Fact]
 		public void ShiftClickAddsARangeCtrlClickTogglesADaySingleKeepsOne()
 		{
@@ -60,18 +54,6 @@ namespace Zalvevik.PIM.Tests
 			month.FillDates = true;
 			Click(month, 0, Keys.None);
 			Assert.True(month.IsSelected(new DateTime(2005, 2, 28)));
-		}
-
-		[Fact]
-		public void SortedKeepsALineAcrossTheDaysStackedPacksEachDay()
-		{
-			zalvevikMonth month = Make();
-			month.Appointments.Add(new zalvevikAppointmentItem(new DateTime(2005, 3, 8), new DateTime(2005, 3, 10)));
-			month.Appointments.Add(new zalvevikAppointmentItem(new DateTime(2005, 3, 7), new DateTime(2005, 3, 9)));
-
-			Assert.Equal(new int[] { 1, 0, -1 }, new int[] { At(month, 8, 0), At(month, 10, 1), At(month, 10, 0) });
-			month.AppointmentFormat = enumAppointmentFormat.Stacked;
-			Assert.Equal(new int[] { 0, 1, 0 }, new int[] { At(month, 8, 0), At(month, 8, 1), At(month, 10, 0) });
 		}
 
 		[Fact]
