@@ -519,7 +519,7 @@ namespace Zalvevik.WinControl.Date
 				// Each format covering the day paints its background; later formats win.
 				foreach(zalvevikDayFormat format in m_collDayFormats)
 				{
-					if(dtDay < format.Start.Date || dtDay > format.End.Date)
+					if(!zalvevikDays.Covers(format.Start, format.End, dtDay))
 						continue;
 					enumFillType enumFill = format.FillType == enumFillType.None ? enumFillType.Solid : format.FillType;
 					zalvevikPainter.PaintBackground(graphics, rcCell, format.BackColor, format.BackColorTo, enumFill);

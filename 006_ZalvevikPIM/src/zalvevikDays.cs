@@ -308,12 +308,12 @@ namespace Zalvevik
 
 		/// <summary>
 		/// Opens the default appointment dialog on the appointment; OK writes the edits into it,
-		/// and the collection redraws the owner.
+		/// and the collection redraws the owner. True after OK.
 		/// </summary>
-		internal void EditAppointment(IWin32Window owner, int nIndex)
+		internal static bool EditAppointment(IWin32Window owner, zalvevikAppointmentItem objAppoint)
 		{
-			using(zalvevikAppointmentDialog dlg = new zalvevikAppointmentDialog(m_colAppointments[nIndex]))
-				dlg.ShowDialog(owner);
+			using(zalvevikAppointmentDialog dlg = new zalvevikAppointmentDialog(objAppoint))
+				return dlg.ShowDialog(owner) == DialogResult.OK;
 		}
 
 		#endregion
