@@ -4,6 +4,7 @@ using System.Xml;
 using System.ComponentModel;
 using System.ComponentModel.Design;
 using System.Reflection;
+using System.Security;
 using Zalvevik.Conversion;
 
 namespace Zalvevik.PIM
@@ -189,7 +190,7 @@ namespace Zalvevik.PIM
 			for(nIndex = 0; nIndex < nCount; nIndex++)
 			{
 				xmlNode = xmlNodes[nIndex];
-				strName = xmlNode.Name.ToUpper();
+				strName = xmlNode.Name.ToUpperInvariant();
 				strValue = xmlNode.InnerText;
 
 				if(strName == "ADDRESS")
@@ -222,10 +223,8 @@ namespace Zalvevik.PIM
 				if(strName == "FORECOLOR")
 					ForeColor = zalvevikConvert.StringToColor(strValue);
 								
-				// The image index is parsed as Int16, so values outside that range throw even
-				// though the property is an int.
 				if(strName == "IMAGE")
-					Image = Convert.ToInt16(strValue);
+					Image = Convert.ToInt32(strValue);
 
 				if(strName == "OWNER")
 					Owner = strValue;
@@ -271,6 +270,11 @@ namespace Zalvevik.PIM
 			m_clrForeColor = Color.Empty;
 		}
 		
+		/// <summary>
+		/// One generator for every entry ID, so items made in the same instant get different IDs.
+		/// </summary>
+		private static Random m_rndEntryID = new Random();
+
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
 		[Bindable(false)]
 		[Browsable(false)]
@@ -284,7 +288,7 @@ namespace Zalvevik.PIM
 			Random rnd;
 			
 			dt = DateTime.Now;
-			rnd = new Random();
+			rnd = m_rndEntryID;
 			strID = String.Empty;
 
 			// Random.Next's upper bound is exclusive, so each letter falls in 65..89, 'A' through
@@ -296,7 +300,7 @@ namespace Zalvevik.PIM
 			strID += rnd.Next(32000).ToString();
 			strID += (char)rnd.Next(65, 90);
 			// Second and millisecond are appended unpadded, e.g. second 5 and millisecond 42 give
-			// "542"; items built in the same instant can share a seed and may get the same ID.
+			// "542".
 			strID += dt.Second.ToString() + dt.Millisecond.ToString();
 
 			m_strEntryID = strID;
@@ -674,13 +678,13 @@ namespace Zalvevik.PIM
 
 				strXML += "<LOCATION>\r\n";
 
-				// Values are concatenated without escaping, so text with markup characters goes
-				// into the XML as is.
+				// Text values are escaped with SecurityElement.Escape, so markup characters stay
+				// inside their element.
 				if(Address.Length > 0)
-					strXML += "<Address>" + Address + "</Address>\r\n";
+					strXML += "<Address>" + SecurityElement.Escape(Address) + "</Address>\r\n";
 
 				if(Address2.Length > 0)
-					strXML += "<Address2>" + Address2 + "</Address2>\r\n";
+					strXML += "<Address2>" + SecurityElement.Escape(Address2) + "</Address2>\r\n";
 
 				if(BackColor != Color.Empty)
 					strXML += "<BackColor>" + zalvevikConvert.ColorToString(BackColor) + "</BackColor>\r\n";
@@ -689,19 +693,19 @@ namespace Zalvevik.PIM
 					strXML += "<BackColorTo>" + zalvevikConvert.ColorToString(BackColorTo) + "</BackColorTo>\r\n";
 
 				if(Cargo.Length > 0)
-					strXML += "<Cargo>" + Cargo + "</Cargo>\r\n";
+					strXML += "<Cargo>" + SecurityElement.Escape(Cargo) + "</Cargo>\r\n";
 
 				if(City.Length > 0)
-					strXML += "<City>" + City + "</City>\r\n";
+					strXML += "<City>" + SecurityElement.Escape(City) + "</City>\r\n";
 									
 				if(Country.Length > 0) 
-					strXML += "<Country>" + Country + "</Country>\r\n";
+					strXML += "<Country>" + SecurityElement.Escape(Country) + "</Country>\r\n";
 
 				if(Data != 0)
 					strXML += "<Data>" + Data.ToString() + "</Data>\r\n";
 
 				if(EntryID.Length > 0)
-					strXML += "<EntryID>" + EntryID + "</EntryID>\r\n";
+					strXML += "<EntryID>" + SecurityElement.Escape(EntryID) + "</EntryID>\r\n";
 					
 				if(ForeColor != Color.Empty)
 					strXML += "<ForeColor>" + zalvevikConvert.ColorToString(ForeColor) + "</ForeColor>\r\n";
@@ -710,7 +714,7 @@ namespace Zalvevik.PIM
 					strXML += "<Image>" + Image.ToString() + "</Image>\r\n";
 
 				if(Owner.Length > 0)
-					strXML += "<Owner>" + Owner + "</Owner>\r\n";
+					strXML += "<Owner>" + SecurityElement.Escape(Owner) + "</Owner>\r\n";
 									
 				if(RecordID != 0) 
 					strXML += "<RecordID>" + RecordID.ToString() + "</RecordID>\r\n";
@@ -718,13 +722,13 @@ namespace Zalvevik.PIM
 				// The state is written under the State tag and the postal code under ZipCode, the
 				// names the XML reader looks for.
 				if(State.Length > 0) 
-					strXML += "<State>" + State + "</State>\r\n";
+					strXML += "<State>" + SecurityElement.Escape(State) + "</State>\r\n";
 
 				if(Title.Length > 0) 
-					strXML += "<Title>" + Title + "</Title>\r\n";
+					strXML += "<Title>" + SecurityElement.Escape(Title) + "</Title>\r\n";
 									
 				if(ZipCode.Length > 0) 
-					strXML += "<ZipCode>" + ZipCode + "</ZipCode>\r\n";
+					strXML += "<ZipCode>" + SecurityElement.Escape(ZipCode) + "</ZipCode>\r\n";
 					
 				strXML += "</LOCATION>\r\n";
 						

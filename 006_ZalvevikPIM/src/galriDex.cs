@@ -112,6 +112,11 @@ namespace Zalvevik.PIM
 					m_objTimer.Dispose();
 					m_objTimer		= null;
 				}
+
+				if(m_objRemind != null)
+				{
+					m_objRemind.Dispose();
+				}
 			}
 			base.Dispose( disposing );
 		}
@@ -134,6 +139,10 @@ namespace Zalvevik.PIM
 		/// </summary>
 		public void OnTimer(object source, EventArgs e)
 		{
+			// A tick that comes while the reminder dialog is open waits for the next one, so it
+			// neither shows the dialog again nor clears the alarm the dialog is showing.
+			if(m_objRemind != null && m_objRemind.Visible)
+				return;
 			
 			//
 			// Check to determine if an alarm should be triggered.  Iterate
@@ -416,6 +425,7 @@ namespace Zalvevik.PIM
 				bRes							= true;
 
 				imgPIM.Dispose();
+				imageStream.Close();
 			}
 
 			return bRes;

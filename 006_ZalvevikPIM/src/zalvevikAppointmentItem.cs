@@ -277,12 +277,12 @@ namespace Zalvevik.PIM
 			{
 				m_dtStart = ReadVCalDate(strVCalendar, "DTSTART");
 				m_dtEnd = ReadVCalDate(strVCalendar, "DTEND");
-				// DESCRIPTION maps to the subject text and SUMMARY to Body. The VCalendar getter
+				// SUMMARY maps to the subject text and DESCRIPTION to Body. The VCalendar getter
 				// writes them the same way, so a round trip keeps them in place.
-				m_strText = ReadVCalProperty(strVCalendar, "DESCRIPTION");
+				m_strText = ReadVCalProperty(strVCalendar, "SUMMARY");
 				m_strLocation = ReadVCalProperty(strVCalendar, "LOCATION");
 				m_strEntryID = ReadVCalProperty(strVCalendar, "UID");
-				m_strBody = ReadVCalProperty(strVCalendar, "SUMMARY");
+				m_strBody = ReadVCalProperty(strVCalendar, "DESCRIPTION");
 			}
 		}
 
@@ -304,7 +304,7 @@ namespace Zalvevik.PIM
 			for(i = 0; i < nCount; i++)
 			{
 				objXmlNode = xmlNodes[i];
-				strNodeText = objXmlNode.Name.ToUpper();
+				strNodeText = objXmlNode.Name.ToUpperInvariant();
 				strData = objXmlNode.InnerText;
 				if(strNodeText == "ALLDAYEVENT")
 				{
@@ -369,17 +369,15 @@ namespace Zalvevik.PIM
 				}
 				if(strNodeText == "IMAGE1")
 				{
-					// Convert.ToInt16 limits these values to the Int16 range, although the
-					// properties are int.
-					Image1 = Convert.ToInt16(strData);
+					Image1 = Convert.ToInt32(strData);
 				}
 				if(strNodeText == "IMAGE2")
 				{
-					Image2 = Convert.ToInt16(strData);
+					Image2 = Convert.ToInt32(strData);
 				}
 				if(strNodeText == "IMAGE3")
 				{
-					Image3 = Convert.ToInt16(strData);
+					Image3 = Convert.ToInt32(strData);
 				}
 				if(strNodeText == "ISRECURRING")
 				{
@@ -396,6 +394,14 @@ namespace Zalvevik.PIM
 				if(strNodeText == "LOCKED")
 				{
 					Locked = Convert.ToBoolean(strData);
+				}
+				if(strNodeText == "MAXTIME")
+				{
+					MaxTime = Convert.ToInt32(strData);
+				}
+				if(strNodeText == "MINTIME")
+				{
+					MinTime = Convert.ToInt32(strData);
 				}
 				if(strNodeText == "READONLY")
 				{
@@ -493,6 +499,11 @@ namespace Zalvevik.PIM
 		}
 
 		/// <summary>
+		/// One generator for every entry ID, so items made in the same instant get different IDs.
+		/// </summary>
+		private static Random m_rndEntryID = new Random();
+
+		/// <summary>
 		/// Creates a unique id for an appointment item.
 		/// </summary>
 		[EditorBrowsable(EditorBrowsableState.Never)]
@@ -501,10 +512,10 @@ namespace Zalvevik.PIM
 		public void CreateEntryID()
 		{
 			// The ID combines random letters, a random number below 32000, and the current second
-			// and millisecond. It is not guaranteed unique. Items created in the same instant can
-			// share a Random seed and produce the same ID.
+			// and millisecond. It is not guaranteed unique, but items created in the same instant
+			// draw different numbers from the one shared generator.
 			DateTime dtNow = DateTime.Now;
-			Random rnd = new Random();
+			Random rnd = m_rndEntryID;
 			string strID = string.Empty;
 			strID = strID + Convert.ToChar(rnd.Next(65, 90));
 			strID = strID + Convert.ToChar(rnd.Next(65, 90));
@@ -645,7 +656,7 @@ namespace Zalvevik.PIM
 			}
 
 			// Offset 8 holds the 'T' and is skipped. The hour, minute and second sit at offsets 9,
-			// 11 and 13. A trailing 'Z' is not read, and the result's Kind is Unspecified.
+			// 11 and 13. A trailing 'Z' marks UTC, which is converted to local time.
 			if(strDate.Length >= 15)
 			{
 				strItems = strDate.Substring(9, 2);
@@ -659,18 +670,22 @@ namespace Zalvevik.PIM
 			}
 
 			DateTime dtNew = new DateTime(nYear, nMonth, nDay, nHour, nMin, nSec);
+			if(strDate.EndsWith("Z"))
+				dtNew = dtNew.ToLocalTime();
 			return dtNew;
 		}
 
 		/// <summary>
 		/// Writes "YYYYMMDDTHHMMSSZ". Each part is zero-padded by prefixing zeros and keeping the
 		/// rightmost digits. Example: hour 9 becomes "009", and the last two characters give "09".
-		/// The time is written as stored, with no conversion.
+		/// The local time is converted to UTC, which the trailing "Z" marks.
 		/// </summary>
 		private string VCalendarDate(DateTime dtValue)
 		{
 			string strTemp;
 			string strDate = "";
+
+			dtValue = dtValue.ToUniversalTime();
 
 			strTemp = ("0000" + dtValue.Year.ToString());
 			strDate = strDate + strTemp.Substring(strTemp.Length - 4, 4);
@@ -1588,12 +1603,12 @@ namespace Zalvevik.PIM
 
 				if(this.Text.Length > 0)
 				{
-					strText = strText + "DESCRIPTION:" + this.Text + "\r\n";
+					strText = strText + "SUMMARY:" + this.Text + "\r\n";
 				}
 
 				if(this.Body.Length > 0)
 				{
-					strText = strText + "SUMMARY:" + this.Body + "\r\n";
+					strText = strText + "DESCRIPTION:" + this.Body + "\r\n";
 				}
 
 				strText += "END:VEVENT" + "\r\n";
@@ -1618,10 +1633,10 @@ namespace Zalvevik.PIM
 					// values.
 					this.Start = ReadVCalDate(strText, "DTSTART");
 					this.End = ReadVCalDate(strText, "DTEND");
-					this.Text = ReadVCalProperty(strText, "DESCRIPTION");
+					this.Text = ReadVCalProperty(strText, "SUMMARY");
 					this.Location = ReadVCalProperty(strText, "LOCATION");
 					this.EntryID = ReadVCalProperty(strText, "UID");
-					this.Body = ReadVCalProperty(strText, "SUMMARY");
+					this.Body = ReadVCalProperty(strText, "DESCRIPTION");
 				}
 			}
 		}

@@ -1,6 +1,7 @@
 using System;
 using System.ComponentModel;
 using System.Drawing;
+using System.Security;
 using System.Xml;
 
 namespace Zalvevik.PIM
@@ -167,8 +168,9 @@ namespace Zalvevik.PIM
 			{ 
 				xmlNode = xmlNodes[i]; 
 
-				// ToUpper makes "Email", "EMAIL" and "email" all match the same branch.
-				txtNodeName = xmlNode.Name.ToUpper();
+				// ToUpperInvariant makes "Email", "EMAIL" and "email" all match the same branch, in any
+				// culture.
+				txtNodeName = xmlNode.Name.ToUpperInvariant();
 				txtNodeValue = xmlNode.InnerText; 
 				
 				if ( txtNodeName == "ADDRESS" )
@@ -215,10 +217,8 @@ namespace Zalvevik.PIM
 				if ( txtNodeName == "FORECOLOR" )
 					ForeColor = Zalvevik.Conversion.zalvevikConvert.StringToColor ( txtNodeValue );
 
-				// Parsed as Int16, so values outside -32768..32767 throw OverflowException even
-				// though the property is an int.
 				if ( txtNodeName == "IMAGE" )
-					Image = Convert.ToInt16 ( txtNodeValue );
+					Image = Convert.ToInt32 ( txtNodeValue );
 				
 				if ( txtNodeName == "LASTNAME" )
 					LastName = txtNodeValue;
@@ -280,6 +280,11 @@ namespace Zalvevik.PIM
 			m_clrForeColor = Color.Empty ;
 		}
 
+		/// <summary>
+		/// One generator for every entry ID, so items made in the same instant get different IDs.
+		/// </summary>
+		private static Random m_rndEntryID = new Random();
+
 		[Browsable(false), Localizable(true), EditorBrowsable(EditorBrowsableState.Never), Bindable (false), DesignerSerializationVisibility (DesignerSerializationVisibility.Hidden)]
 		public void CreateEntryID()
 		{
@@ -289,7 +294,7 @@ namespace Zalvevik.PIM
 			// "KQB1234T745". Random.Next excludes its upper bound, so the letters range from 'A'
 			// up to but not including 'Z'. The ID length varies with the digit counts.
 			DateTime oEntryDate = DateTime.Now;
-			Random oRand = new Random();
+			Random oRand = m_rndEntryID;
 						
 			string strClientID = string.Empty;
 			strClientID += (char) oRand.Next ( 'A', 'Z' );
@@ -724,8 +729,8 @@ namespace Zalvevik.PIM
 			// Writes a CONTACT element with one child per non-default field, in the same
 			// alphabetical order the XML constructor checks. Element names match that
 			// constructor's names once upper-cased, so the output can be read back by passing the
-			// CONTACT element's child nodes to it. Field text is placed between the tags exactly
-			// as stored.
+			// CONTACT element's child nodes to it. Field text is escaped with
+			// SecurityElement.Escape, so markup characters stay inside their element.
 			get 
 			{ 
 				string txtXML = "";
@@ -733,7 +738,7 @@ namespace Zalvevik.PIM
 				txtXML += "<CONTACT>\r\n";
 				
 				if ( Address.Length > 0 )
-					txtXML += "<Address>" + Address + "</Address>\r\n";
+					txtXML += "<Address>" + SecurityElement.Escape(Address) + "</Address>\r\n";
 				
 				// Color.Empty is the "unset" marker, so an explicitly empty colour is left out
 				// rather than written.
@@ -744,34 +749,34 @@ namespace Zalvevik.PIM
 					txtXML += "<BackColorTo>" + Zalvevik.Conversion.zalvevikConvert.ColorToString ( BackColorTo ) + "</BackColorTo>\r\n";
 
 				if ( Body.Length > 0 )
-					txtXML += "<Body>" + Body + "</Body>\r\n";
+					txtXML += "<Body>" + SecurityElement.Escape(Body) + "</Body>\r\n";
 
 				if ( Cargo.Length > 0 )
-					txtXML += "<Cargo>" + Cargo + "</Cargo>\r\n";
+					txtXML += "<Cargo>" + SecurityElement.Escape(Cargo) + "</Cargo>\r\n";
 
 				if ( City.Length > 0 )
-					txtXML += "<City>" + City + "</City>\r\n";
+					txtXML += "<City>" + SecurityElement.Escape(City) + "</City>\r\n";
 				
 				if ( CompanyName.Length > 0 )
-					txtXML += "<CompanyName>" + CompanyName + "</CompanyName>\r\n";
+					txtXML += "<CompanyName>" + SecurityElement.Escape(CompanyName) + "</CompanyName>\r\n";
 
 				if ( Country.Length > 0 )
-					txtXML += "<Country>" + Country + "</Country>\r\n";
+					txtXML += "<Country>" + SecurityElement.Escape(Country) + "</Country>\r\n";
 
 				if ( Data != 0 )
 					txtXML += "<Data>" + Data.ToString() + "</Data>\r\n";
 				
 				if ( EntryID.Length > 0 )
-					txtXML += "<EntryID>" + EntryID + "</EntryID>\r\n";
+					txtXML += "<EntryID>" + SecurityElement.Escape(EntryID) + "</EntryID>\r\n";
 
 				if ( Email.Length > 0 )
-					txtXML += "<Email>" + Email + "</Email>\r\n";
+					txtXML += "<Email>" + SecurityElement.Escape(Email) + "</Email>\r\n";
 
 				if ( FaxNumber.Length > 0 )
-					txtXML += "<FaxNumber>" + FaxNumber + "</FaxNumber>\r\n";
+					txtXML += "<FaxNumber>" + SecurityElement.Escape(FaxNumber) + "</FaxNumber>\r\n";
 				
 				if ( FirstName.Length > 0 )
-					txtXML += "<FirstName>" + FirstName + "</FirstName>\r\n";
+					txtXML += "<FirstName>" + SecurityElement.Escape(FirstName) + "</FirstName>\r\n";
 
 				if ( ForeColor != Color.Empty )
 					txtXML += "<ForeColor>" + Zalvevik.Conversion.zalvevikConvert.ColorToString ( ForeColor ) + "</ForeColor>\r\n";
@@ -782,25 +787,25 @@ namespace Zalvevik.PIM
 					txtXML += "<Image>" + Image.ToString () + "</Image>\r\n";
 
 				if ( LastName.Length > 0 )
-					txtXML += "<LastName>" + LastName + "</LastName>\r\n";
+					txtXML += "<LastName>" + SecurityElement.Escape(LastName) + "</LastName>\r\n";
 				
 				if ( PostalCode.Length > 0 )
-					txtXML += "<PostalCode>" + PostalCode + "</PostalCode>\r\n";
+					txtXML += "<PostalCode>" + SecurityElement.Escape(PostalCode) + "</PostalCode>\r\n";
 
 				if ( RecordID != 0 )
 					txtXML += "<RecordID>" + RecordID.ToString () + "</RecordID>\r\n";
 				
 				if ( State.Length > 0 )
-					txtXML += "<State>" + State + "</State>\r\n";
+					txtXML += "<State>" + SecurityElement.Escape(State) + "</State>\r\n";
 
 				if ( Subject.Length > 0 )
-					txtXML += "<Subject>" + Subject + "</Subject>\r\n";
+					txtXML += "<Subject>" + SecurityElement.Escape(Subject) + "</Subject>\r\n";
 
 				if ( TelephoneNumber.Length > 0 )
-					txtXML += "<TelephoneNumber>" + TelephoneNumber + "</TelephoneNumber>\r\n";
+					txtXML += "<TelephoneNumber>" + SecurityElement.Escape(TelephoneNumber) + "</TelephoneNumber>\r\n";
 
 				if ( Title.Length > 0 )
-					txtXML += "<Title>" + Title + "</Title>\r\n";
+					txtXML += "<Title>" + SecurityElement.Escape(Title) + "</Title>\r\n";
 				
 				txtXML += "</CONTACT>\r\n";
 

@@ -77,7 +77,7 @@ namespace Zalvevik.Conversion
 
 			foreach(XmlNode xmlNode in xmlNodes)
 			{
-				string strName = xmlNode.Name.ToUpper();
+				string strName = xmlNode.Name.ToUpperInvariant();
 
 				if(strName == "YEAR")
 					nYear = Convert.ToInt32(xmlNode.InnerText);

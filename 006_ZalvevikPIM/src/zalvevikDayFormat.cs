@@ -1,6 +1,7 @@
 using System;
 using System.Xml;
 using System.Drawing;
+using System.Security;
 using System.ComponentModel;
 using System.ComponentModel.Design;
 using Zalvevik.Conversion;
@@ -113,7 +114,7 @@ namespace Zalvevik.PIM
 			for(nIndex = 0; nIndex < nCount; nIndex++)
 			{
 				xmlNode = xmlNodes[nIndex];
-				strName = xmlNode.Name.ToUpper();
+				strName = xmlNode.Name.ToUpperInvariant();
 				strValue = xmlNode.InnerText;
 							
 				if(strName == "BACKCOLOR")
@@ -142,10 +143,8 @@ namespace Zalvevik.PIM
 				if(strName == "FORECOLOR")
 					ForeColor = zalvevikConvert.StringToColor(strValue);
 								
-				// The image index is parsed as a 16-bit value, so text outside the Int16 range
-				// throws here even though the property is an int.
 				if(strName == "IMAGE")
-					Image = Convert.ToInt16(strValue);
+					Image = Convert.ToInt32(strValue);
 
 				if(strName == "LOCATIONID")
 					LocationID = strValue;
@@ -441,10 +440,10 @@ namespace Zalvevik.PIM
 				if(BackColorTo != Color.Empty)
 					strXML += "<BackColorTo>" + zalvevikConvert.ColorToString(BackColorTo) + "</BackColorTo>\r\n";
 					
-				// Values are concatenated without escaping, so text containing markup characters
-				// goes into the XML as is.
+				// Text values are escaped with SecurityElement.Escape, so markup characters stay
+				// inside their element.
 				if(ContactID.Length > 0)
-					strXML += "<ContactID>" + ContactID + "</ContactID>\r\n";
+					strXML += "<ContactID>" + SecurityElement.Escape(ContactID) + "</ContactID>\r\n";
 
 				// Enabled is written only when false, which implies the default is true.
 				if(!Enabled)
@@ -463,13 +462,13 @@ namespace Zalvevik.PIM
 					strXML += "<Image>" + Image.ToString() + "</Image>\r\n";
 
 				if(LocationID.Length > 0)
-					strXML += "<LocationID>" + LocationID + "</LocationID>\r\n";
+					strXML += "<LocationID>" + SecurityElement.Escape(LocationID) + "</LocationID>\r\n";
 
 				if(TaskID.Length > 0)
-					strXML += "<TaskID>" + TaskID + "</TaskID>\r\n";
+					strXML += "<TaskID>" + SecurityElement.Escape(TaskID) + "</TaskID>\r\n";
 				
 				if(Text.Length > 0)
-					strXML += "<Text>" + Text + "</Text>\r\n";
+					strXML += "<Text>" + SecurityElement.Escape(Text) + "</Text>\r\n";
 					
 				strXML += "</DAYFORMAT>\r\n";
 						

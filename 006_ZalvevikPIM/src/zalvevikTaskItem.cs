@@ -1,5 +1,6 @@
 using System;
 using System.Drawing;
+using System.Security;
 using System.Xml;
 using System.Windows.Forms;
 using System.ComponentModel;
@@ -218,7 +219,7 @@ namespace Zalvevik.PIM
 				node = xmlNodes[nAct];
 				// Tag names are compared in upper case, so "BackColor" and "BACKCOLOR" both match.
 				// Tags that match nothing are ignored.
-				strTag = node.Name.ToUpper();
+				strTag = node.Name.ToUpperInvariant();
 				strContent = node.InnerText;
 				// Values go through the public setters, so each tag read raises PropertyChanged
 				// for any handler already attached.
@@ -227,8 +228,8 @@ namespace Zalvevik.PIM
 				if (strTag =="BODY") Body = strContent;
 				if (strTag =="CARGO") Cargo = strContent;
 				if (strTag =="CATEGORIES") Categories = strContent;
-				// The Convert calls throw on text they cannot parse. For IMAGE and PERCENTCOMPLETE
-				// they also throw on values outside the Int16 range.
+				// The Convert calls throw on text they cannot parse. For PERCENTCOMPLETE they also
+				// throw on values outside the Int16 range.
 				if (strTag =="COMPLETE") Complete = Convert.ToBoolean(strContent);
 				if (strTag =="DATA") Data = Convert.ToInt32(strContent);
 				// Dates are read from the node's child elements rather than its inner text,
@@ -236,7 +237,7 @@ namespace Zalvevik.PIM
 				if (strTag =="DUEDATE") DueDate = zalvevikConvert.XMLToDate(node.ChildNodes);
 				if (strTag =="ENTRYID") EntryID = strContent;
 				if (strTag =="FORECOLOR") ForeColor = zalvevikConvert.StringToColor(strContent);
-				if (strTag =="IMAGE") Image = Convert.ToInt16(strContent);
+				if (strTag =="IMAGE") Image = Convert.ToInt32(strContent);
 				if (strTag =="OWNER") Owner = strContent;
 				if (strTag =="PERCENTCOMPLETE") PercentComplete = Convert.ToInt16(strContent);
 				if (strTag =="RECORDID") RecordID = Convert.ToInt32(strContent);
@@ -287,6 +288,11 @@ namespace Zalvevik.PIM
 		}
 
 		/// <summary>
+		/// One generator for every entry ID, so items made in the same instant get different IDs.
+		/// </summary>
+		private static Random m_rndEntryID = new Random();
+
+		/// <summary>
 		/// Création aléatoire d'un identificateur de tâche
 		/// </summary>
 		[
@@ -302,7 +308,7 @@ namespace Zalvevik.PIM
 			// current second and millisecond joined without padding. Random.Next's upper bound is
 			// exclusive, so each letter falls between 'A' and 'Y'.
 			DateTime dtNow = DateTime.Now;
-			Random r = new System.Random();
+			Random r = m_rndEntryID;
 			string strID = string.Empty;
 			strID += (char) r.Next (65, 90);
 			strID += (char) r.Next (65, 90);
@@ -701,28 +707,29 @@ namespace Zalvevik.PIM
 				// SetDefaults or the constructor would restore, so reading the XML back gives the
 				// same item.
 				strXML += @"<TASK>" + "\r\n";
-				// Text values are inserted exactly as they stand.
+				// Text values are escaped with SecurityElement.Escape, so markup characters stay
+				// inside their element.
 				if (BackColor!= Color.Empty) strXML += @"<BackColor>"+ zalvevikConvert.ColorToString(BackColor) +@"</BackColor>" + "\r\n";
 				if (BackColorTo!= Color.Empty) strXML += @"<BackColorTo>"+ zalvevikConvert.ColorToString(BackColorTo) +@"</BackColorTo>" + "\r\n";				
-				if (Body.Length > 0) strXML += @"<Body>"+ Body +@"</Body>" + "\r\n";
-				if (Cargo.Length > 0) strXML += @"<Cargo>"+ Cargo +@"</Cargo>" + "\r\n";
-				if (Categories.Length > 0) strXML += @"<Categories>"+ Categories +@"</Categories>" + "\r\n";
+				if (Body.Length > 0) strXML += @"<Body>"+ SecurityElement.Escape(Body) +@"</Body>" + "\r\n";
+				if (Cargo.Length > 0) strXML += @"<Cargo>"+ SecurityElement.Escape(Cargo) +@"</Cargo>" + "\r\n";
+				if (Categories.Length > 0) strXML += @"<Categories>"+ SecurityElement.Escape(Categories) +@"</Categories>" + "\r\n";
 				if (Complete) strXML += @"<Complete>"+ Complete.ToString() +@"</Complete>" + "\r\n";
 				if (Data!=0) strXML += @"<Data>"+ Data.ToString() +@"</Data>" + "\r\n";
 				// An unset DateTime has year 1, so the year test skips dates that were never
 				// assigned. For example, default(DateTime) is not written, while 2 March 2024 is.
 				if (DueDate.Year >10) strXML += @"<DueDate>"+ zalvevikConvert.DateToXML(DueDate) +@"</DueDate>" + "\r\n";
-				if (EntryID.Length>0) strXML += @"<EntryID>"+ EntryID +@"</EntryID>" + "\r\n";
+				if (EntryID.Length>0) strXML += @"<EntryID>"+ SecurityElement.Escape(EntryID) +@"</EntryID>" + "\r\n";
 				if (ForeColor!= Color.Empty) strXML += @"<ForeColor>"+ zalvevikConvert.ColorToString(ForeColor) +@"</ForeColor>" + "\r\n";				
 				if (Image != -1) strXML += @"<Image>"+ Image.ToString() +@"</Image>" + "\r\n";
-				if (Owner.Length > 0) strXML += @"<Owner>"+ Owner +@"</Owner>" + "\r\n";
+				if (Owner.Length > 0) strXML += @"<Owner>"+ SecurityElement.Escape(Owner) +@"</Owner>" + "\r\n";
 				if (PercentComplete>0) strXML += @"<PercentComplete>"+ PercentComplete.ToString() +@"</PercentComplete>" + "\r\n";
 				if (RecordID !=0) strXML += @"<RecordID>"+ RecordID.ToString() +@"</RecordID>" + "\r\n";
 				if (StartDate.Year >10) strXML += @"<StartDate>"+ zalvevikConvert.DateToXML(StartDate) +@"</StartDate>" + "\r\n";
 				// Status is written by its enum name, which the XML constructor compares against
 				// the same names.
 				if (Status != enumStatus.NotStarted) strXML += @"<Status>"+ Status +@"</Status>" + "\r\n";
-				if (Subject.Length > 0) strXML += @"<Subject>"+ Subject +@"</Subject>" + "\r\n";
+				if (Subject.Length > 0) strXML += @"<Subject>"+ SecurityElement.Escape(Subject) +@"</Subject>" + "\r\n";
 				
 				strXML += @"</TASK>" + "\r\n";
 

@@ -92,6 +92,36 @@ namespace Zalvevik.PIM.Tests
 		}
 
 		[Fact]
+		public void ATickWhileTheReminderIsOpenNeitherReopensItNorClearsItsAlarm()
+		{
+			using(galriDex dex = new galriDex())
+			{
+				dex.ReminderDialog = true;
+				zalvevikAppointmentItem first = Due(10, 12);
+				zalvevikAppointmentItem later = Due(60, 5);
+				zalvevikAppointmentItem second = Due(10, 12);
+				dex.Alarms.Add(first);
+				dex.Alarms.Add(later);
+				dex.Alarms.Add(second);
+				// Each time the reminder shows: the tick that Windows Forms' timer makes while the
+				// modal dialog waits, then Snooze.
+				dex.m_objRemind.VisibleChanged += delegate
+				{
+					if(dex.m_objRemind.Visible)
+					{
+						dex.m_objRemind.BeginInvoke(new MethodInvoker(((Button) dex.m_objRemind.Controls["btnSnooze"]).PerformClick));
+						dex.OnTimer(null, EventArgs.Empty);
+					}
+				};
+
+				dex.OnTimer(null, EventArgs.Empty);
+
+				Assert.Equal(new int[] { 7, 5, 7 }, new int[] { first.ReminderMinutesBeforeStart, later.ReminderMinutesBeforeStart, second.ReminderMinutesBeforeStart });
+				Assert.Equal(3, dex.Alarms.Count);
+			}
+		}
+
+		[Fact]
 		public void OpenItemEditsTheAppointmentThroughTheAppointmentDialog()
 		{
 			using(galriDex dex = new galriDex())

@@ -1,5 +1,7 @@
 using System;
 using System.Drawing;
+using System.Globalization;
+using System.Threading;
 using System.Xml;
 using Xunit;
 using Zalvevik;
@@ -29,6 +31,8 @@ namespace Zalvevik.PIM.Tests
 			item.Location = "Room 4";
 			item.ReminderMinutesBeforeStart = 15;
 			item.ReminderSet = true;
+			item.MaxTime = 120;
+			item.MinTime = 30;
 
 			zalvevikAppointmentItem copy = new zalvevikAppointmentItem(Read(item.XMLString));
 
@@ -39,10 +43,27 @@ namespace Zalvevik.PIM.Tests
 			Assert.Equal(item.Font, copy.Font);
 			Assert.Equal(enumFillType.Diamond, copy.FillType);
 			Assert.Equal("Budget <review>", copy.Text);
+			Assert.Equal(120, copy.MaxTime);
 		}
 
 		[Fact]
 		public void DayFormatContactLocationAndTaskXmlRoundTrips()
+		{
+			// Turkish upper-cases "i" to a dotted capital, so tag names must be compared
+			// culture-free.
+			CultureInfo culture = Thread.CurrentThread.CurrentCulture;
+			Thread.CurrentThread.CurrentCulture = new CultureInfo("tr-TR");
+			try
+			{
+				RoundTrips();
+			}
+			finally
+			{
+				Thread.CurrentThread.CurrentCulture = culture;
+			}
+		}
+
+		private static void RoundTrips()
 		{
 			zalvevikDayFormat format = new zalvevikDayFormat(new DateTime(2005, 1, 13), new DateTime(2005, 1, 4));
 			format.BackColor = Color.Wheat;
@@ -51,27 +72,27 @@ namespace Zalvevik.PIM.Tests
 			format.Font = new Font("DejaVu Serif", 12f, FontStyle.Bold);
 			format.Enabled = false;
 			format.Image = -2;
-			format.Text = "Colors";
+			format.Text = "Colors & <b>";
 			zalvevikDayFormat formatCopy = new zalvevikDayFormat(Read(format.XMLString));
 			Assert.Equal(format.XMLString, formatCopy.XMLString);
 			Assert.Equal(new DateTime(2005, 1, 4), formatCopy.Start);
 			Assert.False(formatCopy.Enabled);
 
 			zalvevikContactItem contact = new zalvevikContactItem("Mr");
-			contact.FirstName = "Ann";
+			contact.FirstName = "Ann & Co";
 			contact.LastName = "Lee";
 			contact.ForeColor = Color.Indigo;
 			contact.RecordID = 7;
 			Assert.Equal(contact.XMLString, new zalvevikContactItem(Read(contact.XMLString)).XMLString);
 
 			zalvevikLocationItem location = new zalvevikLocationItem();
-			location.Title = "Head office";
+			location.Title = "Head <office>";
 			location.City = "Springfield";
 			location.BackColor = Color.FromArgb(255, 9, 8, 7);
 			Assert.Equal(location.XMLString, new zalvevikLocationItem(Read(location.XMLString)).XMLString);
 
 			zalvevikTaskItem task = new zalvevikTaskItem();
-			task.Subject = "Inventory";
+			task.Subject = "Inventory & stock";
 			task.StartDate = new DateTime(2005, 2, 1, 8, 0, 0);
 			task.DueDate = new DateTime(2005, 2, 3, 17, 30, 0);
 			task.Status = zalvevikTaskItem.enumStatus.InProgress;
@@ -96,6 +117,9 @@ namespace Zalvevik.PIM.Tests
 			Assert.Equal("Room 4", copy.Location);
 			Assert.Equal("ID42", copy.EntryID);
 			Assert.Equal("Bring the figures", copy.Body);
+			// SUMMARY is the subject and DESCRIPTION the body, as other calendars read them.
+			Assert.Contains("SUMMARY:Review\r\n", item.VCalendar);
+			Assert.Contains("DESCRIPTION:Bring the figures\r\n", item.VCalendar);
 		}
 
 		[Fact]
