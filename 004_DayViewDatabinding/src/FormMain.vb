@@ -150,7 +150,7 @@ Public Class FormMain
 			odbCommand.Parameters.Add("@apptDate2End", dtDate2LoadEnd)
 			cmdString = "SELECT Appointments.AppointmentID, Appointments.StartDateTime, Appointments.EndDateTime, Appointments.LocationID, Appointments.ContactID, Appointments.AppointmentText, Appointments.AllDayEvent " _
 						& "FROM Appointments " _
-						& "WHERE (Appointments.StartDateTime >= @apptDate2Start <= @apptDate2End)"
+						& "WHERE (Appointments.StartDateTime >= @apptDate2Start AND Appointments.StartDateTime <= @apptDate2End)"
 			odbCommand.Connection = odbConn
 			odbCommand.CommandText = cmdString
 			odbDataReader = odbCommand.ExecuteReader()
@@ -178,6 +178,9 @@ Public Class FormMain
 			Loop
 			odbDataReader.Close()
 		Catch ex As Exception
+			' A row that fails to read leaves the reader open, which would block the shared
+			' command, so it is closed here.
+			If Not odbDataReader Is Nothing Then odbDataReader.Close()
 			MessageBox.Show("Error: " & ex.ToString, "Error")
 		End Try
 	End Sub
@@ -310,6 +313,7 @@ Public Class FormMain
 		intAppointment2Edit = intAppt2EditIndex
 		ZalvevikDayView1.SelectedAppointment = -1
 		f.ShowDialog(Me)
+		f.Dispose()
 	End Sub
 
 	Private Sub ZalvevikDayView1_BeforeAppointmentAdd(ByVal sender As Object, ByVal e As Zalvevik.WinControl.DayView.BeforeAppointmentAddEventArgs) Handles ZalvevikDayView1.BeforeAppointmentAdd
