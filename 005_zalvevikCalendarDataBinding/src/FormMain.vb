@@ -188,7 +188,7 @@ Public Class FormMain
             "Appointments.EndDateTime, Appointments.LocationID, " & _
             "Appointments.ContactID, Appointments.AppointmentText, Appointments.AllDayEvent " & _
             "FROM Appointments " & _
-            "WHERE (Appointments.StartDateTime >= @apptDate2Start <= @apptDate2End)"
+            "WHERE (Appointments.StartDateTime >= @apptDate2Start AND Appointments.StartDateTime <= @apptDate2End)"
 
             odbCommand.Connection = odbConn
             odbCommand.CommandText = cmdString
@@ -224,6 +224,9 @@ Public Class FormMain
             Loop
             odbDataReader.Close()
         Catch errConn As Exception
+            ' A row that fails to read leaves the reader open, which would block the shared
+            ' command, so it is closed here.
+            If Not odbDataReader Is Nothing Then odbDataReader.Close()
             MessageBox.Show("Error: " & errConn.ToString, "Error")
         End Try
     End Sub
@@ -252,7 +255,8 @@ Public Class FormMain
         ''Load the needed location info into the Calendar's Locations Collection
         LoadLocations()
         ''Load the needed appointments into the Calendar's Appointment Collection
-        LoadAppointments(ZalvevikCalendar1.Date, ZalvevikCalendar1.DateEnd)
+        ' The range shown, from DateStart to the end of DateEnd's day.
+        LoadAppointments(ZalvevikCalendar1.DateStart, ZalvevikCalendar1.DateEnd.AddDays(1))
         ''Default the calendar date to today
         ''Satisfy all the binding operations and start the calendar
         ZalvevikCalendar1.Date = Today
@@ -329,6 +333,7 @@ Public Class FormMain
         intAppointment2Edit = intAppt2EditIndex
         ''Voila!   Pop out!   Show it!   Woof!
         frmAppointmentDetail.ShowDialog(Me)
+        frmAppointmentDetail.Dispose()
     End Sub
     ''Change from date time format to the data base date format
     Function Date2Parameter(ByVal dt2Convert As Date) As Object
@@ -517,15 +522,15 @@ Public Class FormMain
         ''The rest are merely convenience items.
         frmAppointmentDetail.DateTimePickerStartDate.Value = dtCalendarDateOver
         ''Set to the top of the hour
-        frmAppointmentDetail.DateTimePickerStartTime.Value = Date.Now.AddMinutes(-1 * Date.Now.Minute)
-        ' The start time has its minutes removed but keeps its seconds, so 14:37:25 becomes
-        ' 14:00:25. The end time below is then 15:00:25.
+        frmAppointmentDetail.DateTimePickerStartTime.Value = Date.Today.AddHours(Date.Now.Hour)
+        ' 14:37:25 becomes 14:00:00, and the end time below is then 15:00:00.
         frmAppointmentDetail.DateTimePickerEndDate.Value = dtCalendarDateOver
         ''Add an hour to the event, otherwise users might not want to change anything.
         frmAppointmentDetail.DateTimePickerEndTime.Value = frmAppointmentDetail.DateTimePickerStartTime.Value.AddHours(1)
         frmAppointmentDetail.TextBoxSubject.Text = ""
         ''Pop outside and play
         frmAppointmentDetail.ShowDialog(Me)
+        frmAppointmentDetail.Dispose()
     End Sub
 #End Region
 

@@ -79,6 +79,10 @@ Public Class FormMainTests
         Assert.Equal({10, 4, 4}, {Cal.Appointments.Count, Cal.Contacts.Count, Cal.Locations.Count})
         Assert.Equal(Today.AddHours(9), Find("1").Start)
         Assert.Equal("Baker", Cal.Contacts(0).LastName)
+        ' Rows on the first and the last day shown load; one on the day after does not.
+        Dim rows = String.Join(", ", Array.ConvertAll({Cal.DateStart, Cal.DateEnd, Cal.DateEnd.AddDays(1)}, Function(d) "('" & d.ToString("yyyy-MM-dd") & " 09:00:00', '" & d.ToString("yyyy-MM-dd") & " 10:00:00')"))
+        Process.Start(New ProcessStartInfo("sqlite3", """" & IO.Path.Combine(Application.StartupPath, "CTdotNetDemoData.mdb") & """ ""INSERT INTO Appointments (StartDateTime, EndDateTime) VALUES " & rows & """") With {.UseShellExecute = False}).WaitForExit()
+        Assert.Equal(12, Restart().Appointments.Count)
     End Sub
 
     <Fact>
