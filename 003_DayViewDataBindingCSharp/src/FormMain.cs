@@ -396,6 +396,10 @@ namespace DayViewDataBindingCSharp
 			}
 			catch(System.Exception err)
 			{
+				// A row that fails to read leaves the reader open, which would block the shared
+				// command, so it is closed here.
+				if(m_odbDataReader != null)
+					m_odbDataReader.Close();
 				System.Windows.Forms.MessageBox.Show("Error: " + err.ToString(), "Error");
 			}
 		}
@@ -533,6 +537,7 @@ namespace DayViewDataBindingCSharp
 			this.zalvevikDayView1.SelectedAppointment = -1;
 			intAppointment2Edit = m_intAppointment2Edit;
 			frmApptDetail.ShowDialog(this);
+			frmApptDetail.Dispose();
 		}
 
 		private void zalvevikDayView1_BeforeAppointmentAdd(object sender, BeforeAppointmentAddEventArgs e)
