@@ -126,7 +126,7 @@ Public Class Form1
         df.Start = New Date(d.Year, d.Month, 25)
         df.End = New Date(d.Year, d.Month, 28)
 
-        lblAction.Text = "There should now be 3 dates near the bottom of the control containing a custom image."
+        lblAction.Text = "There should now be 4 dates near the bottom of the control containing a custom image."
 
         df.Image = -2
         ZalvevikMonth1.DayFormats.Add(df)
