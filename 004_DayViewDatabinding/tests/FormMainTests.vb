@@ -93,7 +93,7 @@ Public Class FormMainTests
 		Assert.Equal(4, View.Contacts.Count)
 		Assert.Equal(4, View.Locations.Count)
 		Assert.Equal(Today.AddHours(9), Find("1").Start)
-		' A row a week after the seventh day shown is outside the week the view loads.
+		' A row two weeks from today is outside the week the view loads.
 		Dim strDay As String = Today.AddDays(14).ToString("yyyy-MM-dd")
 		Dim psi As New ProcessStartInfo("sqlite3", """" & Path.Combine(Application.StartupPath, "DayViewDemo.mdb") & """ ""INSERT INTO Appointments (StartDateTime, EndDateTime) VALUES ('" & strDay & " 09:00:00', '" & strDay & " 10:00:00')""")
 		psi.UseShellExecute = False
