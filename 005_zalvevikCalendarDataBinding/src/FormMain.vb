@@ -468,7 +468,6 @@ Public Class FormMain
     Function GetAppointmentInfo(ByVal intAppointmentID) As Object
         ' The parameter is an index into the calendar's Appointments collection, converted with
         ' CInt below, not a database ID.
-        Dim objReturn As Object
         Dim zalvevikAppointmentItem As New zalvevikAppointmentItem()
         ''Given the appointment ID get 
         ''The appointment item from the calendar collection
@@ -496,8 +495,7 @@ Public Class FormMain
         ' by CR/LF.
         strLine += vbCrLf & zalvevikAppointmentItem.Text
         ''Return the entire line to the calling routine
-        objReturn = strLine
-        GetAppointmentInfo = objReturn
+        GetAppointmentInfo = strLine
     End Function
     ''Load information stored in html file
     ''and display when the info button is selected
