@@ -73,7 +73,7 @@ Public Class FormMain
 	Private Sub MakeAppointmentsCurrent() 'routine will update the dates if necessary.
 		Dim dtDatabaseDate As [Date]
 		cmdString = "SELECT System.DataBaseDate FROM System"
-		odbCommand.Connection = odbconn
+		odbCommand.Connection = odbConn
 		odbCommand.CommandText = cmdString
 		odbDataReader = odbCommand.ExecuteReader
 		Do While odbDataReader.Read()
@@ -89,13 +89,13 @@ Public Class FormMain
 			cmdString = "UPDATE Appointments SET Appointments.StartDateTime = DateAdd('d', " & intDaysDifference.ToString & ",[Appointments]![StartDateTime]), " _
 			   & "Appointments.EndDateTime = DateAdd('d'," & intDaysDifference.ToString & " ,[Appointments]![EndDateTime])"
 			odbCommand.CommandText = cmdString
-			odbCommand.Connection = odbconn
+			odbCommand.Connection = odbConn
 			odbCommand.ExecuteNonQuery()
 			' Stamping the date keeps a second run on the same day from shifting again.
 			' DateDiff by day counts calendar days, so the time part of NOW() does not matter.
 			cmdString = "UPDATE System SET System.DataBaseDate = NOW()"
 			odbCommand.CommandText = cmdString
-			odbCommand.Connection = odbconn
+			odbCommand.Connection = odbConn
 			odbCommand.ExecuteNonQuery()
 		End If
 	End Sub
@@ -258,7 +258,7 @@ Public Class FormMain
 			   & "WHERE Appointments.AppointmentID = " _
 			   & dvAppt2Save.EntryID
 		odbCommand.CommandText = cmdString
-		odbCommand.Connection = odbconn
+		odbCommand.Connection = odbConn
 		' OLE DB binds parameters by position, not by name, so parameters left over from
 		' LoadAppointments must be cleared or they would fill the @AppointmentText slot.
 		odbCommand.Parameters.Clear()
