@@ -71,7 +71,7 @@ Public Class FormMain
 	End Sub
 
 	Private Sub MakeAppointmentsCurrent() 'routine will update the dates if necessary.
-		Dim dtDatabaseDate As [Date]
+		Dim dtDatabaseDate As Date
 		cmdString = "SELECT System.DataBaseDate FROM System"
 		odbCommand.Connection = odbConn
 		odbCommand.CommandText = cmdString
