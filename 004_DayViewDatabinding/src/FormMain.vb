@@ -171,8 +171,7 @@ Public Class FormMain
 				l_AP.ContactID = CStr(odbDataReader("ContactID"))
 				l_AP.LocationID = CStr(odbDataReader("LocationID"))
 				l_AP.RecordID = CInt(odbDataReader("AppointmentID"))
-				Dim intTempIDHolder As Integer = CInt(odbDataReader("AppointmentID"))
-				l_AP.EntryID = intTempIDHolder.ToString
+				l_AP.EntryID = CInt(odbDataReader("AppointmentID")).ToString
 				ZalvevikDayView1.Appointments.Add(l_AP)
 
 			Loop
@@ -206,9 +205,7 @@ Public Class FormMain
 
 	Private Sub ZalvevikDayView1_AfterAppointmentChange(ByVal sender As Object, ByVal e As Zalvevik.WinControl.DayView.AfterAppointmentChangeEventArgs) Handles ZalvevikDayView1.AfterAppointmentChange
 		'saves Appointment to date table
-		Dim dvAppt2Save As New Zalvevik.PIM.zalvevikAppointmentItem
-		dvAppt2Save = ZalvevikDayView1.Appointments.Item(e.Index)
-		SaveAppointment2Table(dvAppt2Save)
+		SaveAppointment2Table(ZalvevikDayView1.Appointments.Item(e.Index))
 	End Sub
 
 	Private Sub DeleteAppointment(ByVal intApptIndex As Integer)
@@ -230,9 +227,7 @@ Public Class FormMain
 	End Sub
 
 	Private Sub ZalvevikDayView1_AppointmentTextChange(ByVal sender As Object, ByVal e As Zalvevik.WinControl.DayView.AppointmentTextChangeEventArgs) Handles ZalvevikDayView1.AppointmentTextChange
-		Dim dvAppt2Save As New Zalvevik.PIM.zalvevikAppointmentItem
-		dvAppt2Save = ZalvevikDayView1.Appointments.Item(e.Index)
-		SaveAppointment2Table(dvAppt2Save)
+		SaveAppointment2Table(ZalvevikDayView1.Appointments.Item(e.Index))
 	End Sub
 
 	Private Sub ZalvevikDayView1_AfterAppointmentSelect(ByVal sender As Object, ByVal e As Zalvevik.WinControl.DayView.AfterAppointmentSelectEventArgs) Handles ZalvevikDayView1.AfterAppointmentSelect
