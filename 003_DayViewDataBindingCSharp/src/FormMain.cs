@@ -491,7 +491,7 @@ namespace DayViewDataBindingCSharp
 				", Appointments.LocationID = " + strLocationID + ", Appointments.ContactID = " + 
 				strContactID + " WHERE Appointments.AppointmentID = " + dvAppt2Save.EntryID;
 			m_odbCommand.Parameters.Clear();
-			m_odbCommand.Parameters.AddWithValue("@apptText", (object)dvAppt2Save.Text ?? "");
+			m_odbCommand.Parameters.AddWithValue("@apptText", dvAppt2Save.Text ?? "");
 			m_odbCommand.CommandText = m_cmdString;
 			m_odbCommand.Connection = m_odbConn;
 			m_odbCommand.ExecuteNonQuery();
