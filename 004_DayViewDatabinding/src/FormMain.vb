@@ -81,7 +81,7 @@ Public Class FormMain
 		Loop
 		odbDataReader.Close()
 		Dim intDaysDifference As Integer
-		intDaysDifference = CInt(DateDiff(DateInterval.Day, dtDatabaseDate, Today))
+		intDaysDifference = CInt(DateDiff(DateInterval.Day, dtDatabaseDate.Date, Today))
 		' A nonzero Integer counts as True, so rows are shifted only when the stored date is
 		' not today. For example, a stored date 3 days back gives 3, and every start and end
 		' moves forward 3 days.
@@ -92,7 +92,7 @@ Public Class FormMain
 			odbCommand.Connection = odbConn
 			odbCommand.ExecuteNonQuery()
 			' Stamping the date keeps a second run on the same day from shifting again.
-			' DateDiff by day counts calendar days, so the time part of NOW() does not matter.
+			' Only the stamp's date is counted, so the time part of NOW() does not matter.
 			cmdString = "UPDATE System SET System.DataBaseDate = NOW()"
 			odbCommand.CommandText = cmdString
 			odbCommand.Connection = odbConn

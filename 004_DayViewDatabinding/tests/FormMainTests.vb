@@ -100,6 +100,14 @@ Public Class FormMainTests
 		Process.Start(psi).WaitForExit()
 		Restart()
 		Assert.Equal(10, View.Appointments.Count)
+		' Rows a day behind and a stamp of yesterday late in the day: a start moves the rows on to
+		' today and stamps today, so a second start moves nothing.
+		psi.Arguments = """" & Path.Combine(Application.StartupPath, "DayViewDemo.mdb") & """ ""UPDATE Appointments SET StartDateTime = datetime(StartDateTime, '-1 day'), EndDateTime = datetime(EndDateTime, '-1 day'); UPDATE System SET DataBaseDate = '" & Today.AddMinutes(-1).ToString("yyyy-MM-dd HH:mm:ss") & "'"""
+		Process.Start(psi).WaitForExit()
+		Restart()
+		Assert.Equal(Today.AddHours(9), Find("1").Start)
+		Restart()
+		Assert.Equal(Today.AddHours(9), Find("1").Start)
 	End Sub
 
 	<Fact>

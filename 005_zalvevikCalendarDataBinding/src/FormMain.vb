@@ -103,9 +103,9 @@ Public Class FormMain
         ''If the dates are different, apply the difference
         ''between the two to all appointment information, adjusting the
         ''appointment to the application date.
-        intDaysChange = CInt(DateDiff(DateInterval.Day, dtChangeDate, Today))
+        intDaysChange = CInt(DateDiff(DateInterval.Day, dtChangeDate.Date, Today))
         ' The shift is the number of days between the stored date and today. For example, a stored
-        ' date exactly 3 days before today gives 3, and every Start and End moves 3 days later.
+        ' date 3 days before today gives 3, and every Start and End moves 3 days later.
         ' When it is 0, neither update runs, so starting again on the same day changes nothing.
         If intDaysChange <> 0 Then
             ' Start and End are shifted by the same amount, so every appointment keeps its

@@ -83,6 +83,13 @@ Public Class FormMainTests
         Dim rows = String.Join(", ", Array.ConvertAll({Cal.DateStart, Cal.DateEnd, Cal.DateEnd.AddDays(1)}, Function(d) "('" & d.ToString("yyyy-MM-dd") & " 09:00:00', '" & d.ToString("yyyy-MM-dd") & " 10:00:00')"))
         Process.Start(New ProcessStartInfo("sqlite3", """" & IO.Path.Combine(Application.StartupPath, "CTdotNetDemoData.mdb") & """ ""INSERT INTO Appointments (StartDateTime, EndDateTime) VALUES " & rows & """") With {.UseShellExecute = False}).WaitForExit()
         Assert.Equal(12, Restart().Appointments.Count)
+        ' Rows a day behind and a stamp of yesterday late in the day: a start moves the rows on to
+        ' today and stamps today, so a second start moves nothing.
+        Process.Start(New ProcessStartInfo("sqlite3", """" & IO.Path.Combine(Application.StartupPath, "CTdotNetDemoData.mdb") & """ ""UPDATE Appointments SET StartDateTime = datetime(StartDateTime, '-1 day'), EndDateTime = datetime(EndDateTime, '-1 day'); UPDATE System SET DataBaseDate = '" & Today.AddMinutes(-1).ToString("yyyy-MM-dd HH:mm:ss") & "'""") With {.UseShellExecute = False}).WaitForExit()
+        Restart()
+        Assert.Equal(Today.AddHours(9), Find("1").Start)
+        Restart()
+        Assert.Equal(Today.AddHours(9), Find("1").Start)
     End Sub
 
     <Fact>
