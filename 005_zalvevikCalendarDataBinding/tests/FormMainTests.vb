@@ -34,6 +34,11 @@ Public Class FormMainTests
         Return Cal
     End Function
 
+    ' Runs SQL on the program's database with sqlite3.
+    Private Shared Sub Sql(ByVal text As String)
+        Process.Start(New ProcessStartInfo("sqlite3", """" & IO.Path.Combine(Application.StartupPath, "CTdotNetDemoData.mdb") & """ """ & text & """") With {.UseShellExecute = False}).WaitForExit()
+    End Sub
+
     Private ReadOnly Property Cal As zalvevikCalendar
         Get
             Return m_f.ZalvevikCalendar1
@@ -81,11 +86,11 @@ Public Class FormMainTests
         Assert.Equal("Baker", Cal.Contacts(0).LastName)
         ' Rows on the first and the last day shown load; one on the day after does not.
         Dim rows = String.Join(", ", Array.ConvertAll({Cal.DateStart, Cal.DateEnd, Cal.DateEnd.AddDays(1)}, Function(d) "('" & d.ToString("yyyy-MM-dd") & " 09:00:00', '" & d.ToString("yyyy-MM-dd") & " 10:00:00')"))
-        Process.Start(New ProcessStartInfo("sqlite3", """" & IO.Path.Combine(Application.StartupPath, "CTdotNetDemoData.mdb") & """ ""INSERT INTO Appointments (StartDateTime, EndDateTime) VALUES " & rows & """") With {.UseShellExecute = False}).WaitForExit()
+        Sql("INSERT INTO Appointments (StartDateTime, EndDateTime) VALUES " & rows)
         Assert.Equal(12, Restart().Appointments.Count)
         ' Rows a day behind and a stamp of yesterday late in the day: a start moves the rows on to
         ' today and stamps today, so a second start moves nothing.
-        Process.Start(New ProcessStartInfo("sqlite3", """" & IO.Path.Combine(Application.StartupPath, "CTdotNetDemoData.mdb") & """ ""UPDATE Appointments SET StartDateTime = datetime(StartDateTime, '-1 day'), EndDateTime = datetime(EndDateTime, '-1 day'); UPDATE System SET DataBaseDate = '" & Today.AddMinutes(-1).ToString("yyyy-MM-dd HH:mm:ss") & "'""") With {.UseShellExecute = False}).WaitForExit()
+        Sql("UPDATE Appointments SET StartDateTime = datetime(StartDateTime, '-1 day'), EndDateTime = datetime(EndDateTime, '-1 day'); UPDATE System SET DataBaseDate = '" & Today.AddMinutes(-1).ToString("yyyy-MM-dd HH:mm:ss") & "'")
         Restart()
         Assert.Equal(Today.AddHours(9), Find("1").Start)
         Restart()
